@@ -671,7 +671,7 @@ Public Class View4Frm
         LoadData()
     End Sub
 
-    Private Sub ZedGraphControl1_ContextMenuBuilder(ByVal sender As ZedGraph.ZedGraphControl, ByVal menuStrip As System.Windows.Forms.ContextMenuStrip, ByVal mousePt As System.Drawing.Point) Handles ZedGraphControl1.ContextMenuBuilder
+    Private Sub ZedGraphControl1_ContextMenuBuilder(ByVal sender As ZedGraph.ZedGraphControl, ByVal menuStrip As System.Windows.Forms.ContextMenuStrip, ByVal mousePt As System.Drawing.Point, ByVal objState As ZedGraph.ZedGraphControl.ContextMenuObjectState) Handles ZedGraphControl1.ContextMenuBuilder
         ' set new names for context menu items 
         Dim item As ToolStripMenuItem
         For Each item In menuStrip.Items
@@ -733,9 +733,8 @@ Public Class View4Frm
             ' coordinates in user units rather than screen pixels
             Dim x As Double
             Dim y As Double
-            Dim y2 As Double
 
-            MyPane.ReverseTransform(mousePt, x, y, y2)
+            MyPane.ReverseTransform(mousePt, x, y)
 
             ' Convert X to Date type
             Dim date1 As DateTime = DateTime.FromOADate(x)

@@ -1,0 +1,39 @@
+Public Class StartTests
+    Inherits ProgrammTest
+
+    <Fact>
+    Public Sub Start_BautMenuesUndAnsichtenAufUndSchreibtDefaultdatei()
+        IO.File.Delete(Defaultdateiname)
+        Dim Haupt As New MainFrm
+        Haupt.Show()
+
+        Dim Menues = Haupt.MenuStrip1.Items.Cast(Of ToolStripMenuItem)().ToList()
+        Assert.Equal(New String() {"File", "View", "Ch1", "Ch2", "Ch3", "Ch4", "Ch5", "Ch6", "Ch7", "Ch8", "Help"}, Menues.Select(Function(m) m.Text).ToArray())
+        For Kanalmenue As Integer = 2 To 9
+            Assert.Equal(38, Menues(Kanalmenue).DropDownItems.Count)
+        Next
+        Assert.Equal("O2 %", Menues(2).DropDownItems(0).Text)
+        Assert.Equal(4, Haupt.Controls.OfType(Of Form)().Count())
+        Assert.True(IO.File.ReadAllLines(Defaultdateiname).Contains(txtDefault38))
+    End Sub
+
+    <Fact>
+    Public Sub HilfeInfo_ZeigtNameUndVersion()
+        Dim Haupt As New MainFrm
+        Haupt.Show()
+        Dim Titel As String = "", Version As String = ""
+        Dim Uhr As New Timer With {.Interval = 200}
+        AddHandler Uhr.Tick, Sub()
+                                 Uhr.Stop()
+                                 Titel = Formulare.InfoFrm.Text
+                                 Version = Formulare.InfoFrm.Label2.Text
+                                 Formulare.InfoFrm.OK_Button.PerformClick()
+                             End Sub
+        Uhr.Start()
+        Dim Hilfe As ToolStripMenuItem = Haupt.MenuStrip1.Items(Haupt.MenuStrip1.Items.Count - 1)
+        Hilfe.DropDownItems(0).PerformClick()
+
+        Assert.Equal("Info", Titel)
+        Assert.Equal("Version 3.05", Version)
+    End Sub
+End Class
