@@ -836,8 +836,7 @@ Public Class RawDataFrm
             Kanaldaten(17).Numerisch = 0
             Kanaldaten(17).Gueltig = False
         Else
-            ' The rounding is applied before the correction factor, not after it.
-            Kanaldaten(17).Numerisch = Math.Round(Kanaldaten(8).Numerisch * 1.33954) * ((21.0 - O2Reference) / (21.0 - Kanaldaten(1).AnzeigeNumerisch))
+            Kanaldaten(17).Numerisch = Math.Round(Kanaldaten(8).Numerisch * 1.33954 * ((21.0 - O2Reference) / (21.0 - Kanaldaten(1).AnzeigeNumerisch)))
             Kanaldaten(17).Gueltig = True
         End If
 
@@ -1040,7 +1039,7 @@ Public Class RawDataFrm
             Kanaldaten(31).Numerisch = 0
             Kanaldaten(31).Gueltig = False
         Else
-            Kanaldaten(31).Numerisch = Math.Round(Kanaldaten(11).Numerisch * 2.01 * (21.0 - O2Reference) / (21.0 - Kanaldaten(1).AnzeigeNumerisch))
+            Kanaldaten(31).Numerisch = Math.Round(Kanaldaten(11).Numerisch * (21.0 - O2Reference) / (21.0 - Kanaldaten(1).AnzeigeNumerisch))
             Kanaldaten(31).Gueltig = True
 
         End If
@@ -1098,7 +1097,7 @@ Public Class RawDataFrm
 
         ' Row index equals channel number. Derived channels read lower-numbered channels computed
         ' earlier in this same pass, so the order of the calls below matters.
-        For zeile = 0 To 37
+        For zeile = 0 To MaxKanal
 
             ' Überprüfen ob Daten noch aktuell sind
             Dim ts As TimeSpan = Now.Subtract(LastValid)
@@ -1176,7 +1175,7 @@ Public Class RawDataFrm
 
             ' The first pass adds one row per channel. Later passes overwrite cells in place, so
             ' row index stays equal to channel number.
-            If DataGridView1.Rows.Count < 38 Then
+            If DataGridView1.Rows.Count < MaxKanal + 1 Then
                 DataGridView1.Rows.Add(DataRow)
             Else
                 For i = 0 To 6

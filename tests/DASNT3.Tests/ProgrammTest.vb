@@ -31,6 +31,31 @@ Public MustInherit Class ProgrammTest
         Return Ziel.GetType().GetMethod(Name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Ziel, Argumente)
     End Function
 
+    ''' <summary>
+    ''' The hex text that MainFrm.SerialPort1_DataReceived makes of the bytes.
+    ''' </summary>
+    Protected Shared Function HexText(ByVal Bytes As IEnumerable(Of Byte)) As String
+        Return String.Concat(Bytes.Select(Function(b) b.ToString("X2")))
+    End Function
+
+    ''' <summary>
+    ''' FF FF, 38 big-endian words (word k = Felder(k - 1), the rest 0), FF FF.
+    ''' </summary>
+    Protected Shared Function BinaerRahmen(ByVal ParamArray Felder() As Integer) As String
+        Dim Bytes As New List(Of Byte) From {&HFF, &HFF}
+        For k As Integer = 0 To 37
+            Dim Wert As Integer = If(k < Felder.Length, Felder(k), 0)
+            Bytes.Add(CByte(Wert >> 8))
+            Bytes.Add(CByte(Wert And &HFF))
+        Next
+        Bytes.AddRange({&HFF, &HFF})
+        Return HexText(Bytes)
+    End Function
+
+    Protected Shared Sub Tick(ByVal Debug As RawDataFrm)
+        Rufe(Debug, "Timer1_Tick", Nothing, EventArgs.Empty)
+    End Sub
+
     Protected Shared Function Feld(ByVal Ziel As Object, ByVal Name As String) As Object
         Return Ziel.GetType().GetField(Name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Ziel)
     End Function
