@@ -1112,7 +1112,7 @@ Public Class RawDataFrm
 
 
                 ' Timeout meldung sollte nur einmal kommen!
-                If Kanaldaten(1).Gueltig = True Then StatusMeldung("Timeout : Receiving no data")
+                If zeile = 1 And Kanaldaten(1).Gueltig = True Then StatusMeldung("Timeout : Receiving no data")
                 ' Channel 1's flag gates the message. Once zeile 1 has been marked invalid,
                 ' nothing more is logged until a frame makes channel 1 valid again.
                 Kanaldaten(zeile).Gueltig = False
