@@ -50,6 +50,37 @@ Public Class EmpfangTests
         Assert.Equal(0, Kanaldaten(COKanal).Numerisch)
     End Sub
 
+    <Fact>
+    Public Sub Demomodus_SpieltDemodatenZeilenweiseUndVonVorn()
+        Dim Zeilen() As String = IO.File.ReadAllLines(Demodateiname)
+        Dim O2 = Function(Zeile As String) Convert.ToInt32(Zeile.Substring(20, 4), 16)
+        DemoMode = True
+        Tick(Debug)
+        Assert.Equal(O2(Zeilen(0)), Kanaldaten(O2Kanal).Numerisch)
+        Tick(Debug)
+        Assert.Equal(O2(Zeilen(1)), Kanaldaten(O2Kanal).Numerisch)
+        Assert.Equal(Convert.ToInt32(Zeilen(1).Substring(24, 4), 16), Kanaldaten(COKanal).Numerisch)
+        For i As Integer = 3 To Zeilen.Length + 2
+            Tick(Debug)
+        Next
+        DemoMode = False
+
+        Assert.Equal(O2(Zeilen(0)), Kanaldaten(O2Kanal).Numerisch)
+        Assert.True(Kanaldaten(O2Kanal).Gueltig)
+    End Sub
+
+    <Fact>
+    Public Sub Debugfenster_ZeigtJedenKanalInDerTabelle()
+        RS232Buffer = BinaerRahmen(105)
+        Tick(Debug)
+
+        Assert.Equal(MaxKanal + 1, Debug.DataGridView1.Rows.Count)
+        Dim Zeile = Debug.DataGridView1.Rows(O2Kanal).Cells.Cast(Of DataGridViewCell)().Take(7).Select(Function(c) c.Value.ToString().Trim()).ToArray()
+        Assert.Equal({"1", "0069h", "105d", "10.5", "True", "O2", "%"}, Zeile)
+        Assert.Equal("EXT-7", Debug.DataGridView1.Rows(EXT7Kanal).Cells(5).Value)
+        Assert.Contains("Received Packets", Debug.Label4.Text)
+    End Sub
+
     <Theory>
     <InlineData("ungerade Laenge", "FFFF000FFFFF00", False, "@F00")>
     <InlineData("beginnt mit F", "FFFFF0010069FFFF", False, "@")>

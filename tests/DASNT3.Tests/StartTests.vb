@@ -36,4 +36,24 @@ Public Class StartTests
         Assert.Equal("Info", Titel)
         Assert.Equal("Version 3.05", Version)
     End Sub
+    <Fact>
+    Public Sub HilfeAnzeigen_GibtPdfNebenDemProgrammAnDenOeffner()
+        Dim Oeffner As String = IO.Path.Combine(Ordner, "xdg-open")
+        Dim Protokoll As String = IO.Path.Combine(Ordner, "geoeffnet.txt")
+        IO.File.Delete(Protokoll)
+        IO.File.WriteAllText(Oeffner, "#!/bin/sh" & vbLf & "echo ""$1"" > '" & Protokoll & "'" & vbLf)
+        Shell("chmod +x " & Oeffner, AppWinStyle.Hide, True)
+        Environment.SetEnvironmentVariable("PATH", Ordner & ":" & Environment.GetEnvironmentVariable("PATH"))
+        Dim Haupt As New MainFrm
+        Haupt.Show()
+
+        Dim Hilfe As ToolStripMenuItem = Haupt.MenuStrip1.Items(Haupt.MenuStrip1.Items.Count - 1)
+        Hilfe.DropDownItems(1).PerformClick()
+        For i As Integer = 1 To 50
+            If IO.File.Exists(Protokoll) Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+
+        Assert.Equal(IO.Path.Combine(IO.Path.GetDirectoryName(Application.ExecutablePath), "DASNT3ENG.PDF"), IO.File.ReadAllText(Protokoll).Trim())
+    End Sub
 End Class
