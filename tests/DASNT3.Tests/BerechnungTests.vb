@@ -56,4 +56,17 @@ Public Class BerechnungTests
 
         Assert.Equal("212", Kanaldaten(TGasKanal).Anzeige)
     End Sub
+    <Fact>
+    Public Sub Mittelwert_ZeigtLaufendenMittelwertUndBeginntNachFehlerNeu()
+        MeanValue = True
+        Empfange(105, 100, 0, 0, 0, 0, 0)
+        Empfange(105, 110, 0, 0, 0, 0, 0)
+        Assert.Equal("77.5", Kanaldaten(COKanal).Anzeige)
+
+        RS232Buffer = "FFFF0069FFFF"
+        Tick(Debug)
+        Empfange(105, 120, 0, 0, 0, 0, 0)
+        MeanValue = False
+        Assert.Equal("40.0", Kanaldaten(COKanal).Anzeige)
+    End Sub
 End Class

@@ -56,6 +56,35 @@ Public MustInherit Class ProgrammTest
         Rufe(Debug, "Timer1_Tick", Nothing, EventArgs.Empty)
     End Sub
 
+    ''' <summary>
+    ''' Runs Aktion once, from the message loop of the modal dialog that the next call opens, as
+    ''' the user who answers that dialog.
+    ''' </summary>
+    Protected Shared Sub Beantworte(ByVal Aktion As Action)
+        Dim Uhr As New Timer With {.Interval = 100}
+        AddHandler Uhr.Tick, Sub()
+                                 Uhr.Stop()
+                                 Aktion()
+                             End Sub
+        Uhr.Start()
+    End Sub
+
+    ''' <summary>
+    ''' Clicks the button with this text on the topmost open form, a dialog of Mono's own.
+    ''' </summary>
+    Protected Shared Sub Klicke(ByVal Text As String)
+        Finde(Application.OpenForms(Application.OpenForms.Count - 1), Text).PerformClick()
+    End Sub
+
+    Private Shared Function Finde(ByVal Behaelter As Control, ByVal Text As String) As Button
+        For Each Element As Control In Behaelter.Controls
+            If TypeOf Element Is Button AndAlso Element.Text = Text Then Return Element
+            Dim Gefunden As Button = Finde(Element, Text)
+            If Gefunden IsNot Nothing Then Return Gefunden
+        Next
+        Return Nothing
+    End Function
+
     Protected Shared Function Feld(ByVal Ziel As Object, ByVal Name As String) As Object
         Return Ziel.GetType().GetField(Name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Ziel)
     End Function

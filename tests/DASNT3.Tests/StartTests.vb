@@ -22,20 +22,18 @@ Public Class StartTests
         Dim Haupt As New MainFrm
         Haupt.Show()
         Dim Titel As String = "", Version As String = ""
-        Dim Uhr As New Timer With {.Interval = 200}
-        AddHandler Uhr.Tick, Sub()
-                                 Uhr.Stop()
-                                 Titel = Formulare.InfoFrm.Text
-                                 Version = Formulare.InfoFrm.Label2.Text
-                                 Formulare.InfoFrm.OK_Button.PerformClick()
-                             End Sub
-        Uhr.Start()
+        Beantworte(Sub()
+                       Titel = Formulare.InfoFrm.Text
+                       Version = Formulare.InfoFrm.Label2.Text
+                       Formulare.InfoFrm.OK_Button.PerformClick()
+                   End Sub)
         Dim Hilfe As ToolStripMenuItem = Haupt.MenuStrip1.Items(Haupt.MenuStrip1.Items.Count - 1)
         Hilfe.DropDownItems(0).PerformClick()
 
         Assert.Equal("Info", Titel)
         Assert.Equal("Version 3.05", Version)
     End Sub
+
     <Fact>
     Public Sub HilfeAnzeigen_GibtPdfNebenDemProgrammAnDenOeffner()
         Dim Oeffner As String = IO.Path.Combine(Ordner, "xdg-open")
