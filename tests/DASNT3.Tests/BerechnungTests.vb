@@ -56,6 +56,7 @@ Public Class BerechnungTests
 
         Assert.Equal("212", Kanaldaten(TGasKanal).Anzeige)
     End Sub
+
     <Fact>
     Public Sub Mittelwert_ZeigtLaufendenMittelwertUndBeginntNachFehlerNeu()
         MeanValue = True
