@@ -568,7 +568,7 @@ Public Class View4Frm
         Dim sw As New StreamWriter(aFilename)
         sw.WriteLine(CSVKopfString)
 
-        For j As Integer = 1 To Kanal1Datenliste.Count - 1
+        For j As Integer = 0 To Kanal1Datenliste.Count - 1
 
             Dim Z1 As Double = Kanal1Datenliste(j).X
             Dim Wert1 As Double = Kanal1Datenliste(j).Y
@@ -627,8 +627,8 @@ Public Class View4Frm
         Dim XLSSpltString2 As String
         Dim XLSSpltString3 As String
 
-        For j As Integer = 1 To Kanal1Datenliste.Count - 1
-            Datum = DateTime.FromOADate(Kanal1Datenliste(j).X)
+        For j As Integer = 1 To Kanal1Datenliste.Count
+            Datum = DateTime.FromOADate(Kanal1Datenliste(j - 1).X)
             XLSSpltString1 = SeperateDateTime(Datum.ToString)
             XLSSpltString2 = XLSSpltString1.Substring(0, XLSSpltString1.IndexOf(";"))
             XLSSpltString3 = XLSSpltString1.Substring(XLSSpltString1.IndexOf(";") + 1, XLSSpltString1.Length - XLSSpltString1.IndexOf(";") - 1)
@@ -636,14 +636,14 @@ Public Class View4Frm
             XLSWriteCellLabel(0, j, XLSSpltString2)
             XLSWriteCellLabel(1, j, XLSSpltString3)
 
-            XLSWriteCellNumber(2, j, Kanal1Datenliste.Item(j).Y)
-            XLSWriteCellNumber(3, j, Kanal2Datenliste.Item(j).Y)
-            XLSWriteCellNumber(4, j, Kanal3Datenliste.Item(j).Y)
-            XLSWriteCellNumber(5, j, Kanal4Datenliste.Item(j).Y)
-            XLSWriteCellNumber(6, j, Kanal5Datenliste.Item(j).Y)
-            XLSWriteCellNumber(7, j, Kanal6Datenliste.Item(j).Y)
-            XLSWriteCellNumber(8, j, Kanal7Datenliste.Item(j).Y)
-            XLSWriteCellNumber(9, j, Kanal8Datenliste.Item(j).Y)
+            XLSWriteCellNumber(2, j, Kanal1Datenliste.Item(j - 1).Y)
+            XLSWriteCellNumber(3, j, Kanal2Datenliste.Item(j - 1).Y)
+            XLSWriteCellNumber(4, j, Kanal3Datenliste.Item(j - 1).Y)
+            XLSWriteCellNumber(5, j, Kanal4Datenliste.Item(j - 1).Y)
+            XLSWriteCellNumber(6, j, Kanal5Datenliste.Item(j - 1).Y)
+            XLSWriteCellNumber(7, j, Kanal6Datenliste.Item(j - 1).Y)
+            XLSWriteCellNumber(8, j, Kanal7Datenliste.Item(j - 1).Y)
+            XLSWriteCellNumber(9, j, Kanal8Datenliste.Item(j - 1).Y)
 
         Next
 

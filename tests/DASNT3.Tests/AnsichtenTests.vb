@@ -174,9 +174,12 @@ Public Class AnsichtenTests
         Assert.Equal(New Byte() {&HA, 0, 0, 0}, Bytes.Skip(Bytes.Length - 4).ToArray())
         Assert.Contains("Gastemp [" & ChrW(&HB0) & "C]", Text.Encoding.GetEncoding(28591).GetString(Bytes))
         Assert.Contains(BitConverter.ToString(BitConverter.GetBytes(12.5)), BitConverter.ToString(Bytes))
+        Dim ErsteZeile() As Byte = {&H3, &H2, &HE, 0, 1, 0, 2, 0, 0, 0}
+        Assert.Contains(BitConverter.ToString(ErsteZeile.Concat(BitConverter.GetBytes(10.5)).ToArray()), BitConverter.ToString(Bytes))
 
         Dim Zeilen() As String = IO.File.ReadAllLines(Csv)
         Assert.StartsWith("Date;Time;O2 [%];CO [ppm];Gastemp [°C]", Zeilen(0))
+        Assert.EndsWith(";10.5;0;0;0;0;0;0;0", Zeilen(1))
         Assert.EndsWith(";12.5;0;0;0;0;0;0;0", Zeilen.Last())
     End Sub
 End Class
