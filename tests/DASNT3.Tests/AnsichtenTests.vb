@@ -137,6 +137,7 @@ Public Class AnsichtenTests
         Dim Grafik As View4Frm = Prozessgrafik()
         Logge(Grafik, 10.5)
         Logge(Grafik, 12)
+        Grafik.Button2.PerformClick()
         Dim Datei As String = IO.Path.Combine(Ordner, "grafik.das")
         IO.File.Delete(Datei)
         Grafik.SaveFileDialog1.FileName = Datei
@@ -159,6 +160,7 @@ Public Class AnsichtenTests
         Logge(Grafik, 10.5)
         Logge(Grafik, 11.5)
         Logge(Grafik, 12.5)
+        Grafik.Button2.PerformClick()
         Dim Xls As String = IO.Path.Combine(Ordner, "export.xls")
         Dim Csv As String = IO.Path.Combine(Ordner, "export.csv")
         For Each Datei As String In {Xls, Csv}
