@@ -661,16 +661,14 @@ Public Class RawDataFrm
     End Sub
 
     Private Sub BerechneKanal3()
-        If CelsiusToFahrenheit Then
-            ' The conversion overwrites Numerisch, so the grid's Decimal column shows the
-            ' Fahrenheit value too.
-            Kanaldaten(3).Numerisch = CToF(Kanaldaten(3).Numerisch)
-
-        End If
-
-
         If Kanaldaten(3).Gueltig = False Then Kanaldaten(3).Numerisch = 0
         Kanaldaten(3).AnzeigeNumerisch = Kanaldaten(3).Numerisch
+
+        If CelsiusToFahrenheit And Kanaldaten(3).Gueltig Then
+            ' Only the display value is converted. Numerisch keeps the received Celsius value,
+            ' so a pass without a new frame does not convert its own result again.
+            Kanaldaten(3).AnzeigeNumerisch = CToF(Kanaldaten(3).Numerisch)
+        End If
         Kanaldaten(3).Anzeige = Format(Kanaldaten(3).AnzeigeNumerisch, "0")
     End Sub
 
@@ -701,8 +699,7 @@ Public Class RawDataFrm
         ' deshalb wichtig falls er auf 0 gesetzt wird!
 
         If CelsiusToFahrenheit Then
-            Kanaldaten(7).Numerisch = CToF(Kanaldaten(7).AnzeigeNumerisch)
-            Kanaldaten(7).AnzeigeNumerisch = CDec(Math.Round(Kanaldaten(7).Numerisch))
+            Kanaldaten(7).AnzeigeNumerisch = CToF(Kanaldaten(7).AnzeigeNumerisch)
         End If
 
 

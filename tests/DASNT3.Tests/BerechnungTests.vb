@@ -49,12 +49,14 @@ Public Class BerechnungTests
     End Sub
 
     <Fact>
-    Public Sub CelsiusToFahrenheit_RechnetGastemperaturUm()
+    Public Sub CelsiusToFahrenheit_RechnetGasUndRaumtemperaturEinmalUm()
         CelsiusToFahrenheit = True
-        Empfange(105, 0, 100, 0, 0, 0, 0)
+        RS232Buffer = BinaerRahmen(105, 0, 100, 0, 0, 0, 0, 200)
+        Tick(Debug)
+        Tick(Debug)
         CelsiusToFahrenheit = False
 
-        Assert.Equal("212", Kanaldaten(TGasKanal).Anzeige)
+        Assert.Equal({"212", "68"}, {Kanaldaten(TGasKanal).Anzeige, Kanaldaten(TRaumKanal).Anzeige})
     End Sub
 
     <Fact>
