@@ -478,17 +478,35 @@ Public Class View4Frm
 
             '' öffne filestream
             Dim aMasterPane As MasterPane
-            Dim FileStream As FileStream
             Dim aSoapFormatter As New System.Runtime.Serialization.Formatters.Soap.SoapFormatter
-            FileStream = New FileStream(OpenFileDialog1.FileName, FileMode.Open, FileAccess.Read, FileShare.Read)
-            aMasterPane = aSoapFormatter.Deserialize(FileStream)
+            aSoapFormatter.Binder = New DASDateiBinder
+            Using FileStream As New FileStream(OpenFileDialog1.FileName, FileMode.Open, FileAccess.Read, FileShare.Read)
+                aMasterPane = aSoapFormatter.Deserialize(FileStream)
 
-            ZedGraphControl1.Refresh()
-            FileStream.Close()
+                ZedGraphControl1.Refresh()
+            End Using
 
             ' start display etc
 
             ZedGraphControl1.MasterPane = aMasterPane
+            ' Curves and data lists now belong to the loaded chart, so logging, export and
+            ' scrolling go on with it.
+            myCurve1 = aMasterPane(0).CurveList(0)
+            myCurve2 = aMasterPane(0).CurveList(1)
+            myCurve3 = aMasterPane(0).CurveList(2)
+            myCurve4 = aMasterPane(0).CurveList(3)
+            myCurve5 = aMasterPane(0).CurveList(4)
+            myCurve6 = aMasterPane(0).CurveList(5)
+            myCurve7 = aMasterPane(0).CurveList(6)
+            myCurve8 = aMasterPane(0).CurveList(7)
+            Kanal1Datenliste = myCurve1.Points
+            Kanal2Datenliste = myCurve2.Points
+            Kanal3Datenliste = myCurve3.Points
+            Kanal4Datenliste = myCurve4.Points
+            Kanal5Datenliste = myCurve5.Points
+            Kanal6Datenliste = myCurve6.Points
+            Kanal7Datenliste = myCurve7.Points
+            Kanal8Datenliste = myCurve8.Points
             ZedGraphControl1.Refresh()
 
             ' allow labels to redraw
@@ -496,6 +514,20 @@ Public Class View4Frm
         End If
 
     End Sub
+
+    ''' <summary>
+    ''' A .das file holds a chart alone, built of ZedGraph and System.Drawing types. Any other type
+    ''' in the file is refused before it is built.
+    ''' </summary>
+    Private Class DASDateiBinder
+        Inherits System.Runtime.Serialization.SerializationBinder
+
+        Public Overrides Function BindToType(ByVal assemblyName As String, ByVal typeName As String) As Type
+            Dim Name As String = New System.Reflection.AssemblyName(assemblyName).Name
+            If Name = "ZedGraph" Or Name = "System.Drawing" Then Return Nothing
+            Throw New System.Runtime.Serialization.SerializationException("No chart type: " & typeName)
+        End Function
+    End Class
 
     Private Sub ExportData()
 

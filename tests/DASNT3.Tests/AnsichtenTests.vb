@@ -152,6 +152,15 @@ Public Class AnsichtenTests
         Dim Kurve As ZedGraph.CurveItem = Grafik.ZedGraphControl1.GraphPane.CurveList(0)
         Assert.Equal("O2 %", Kurve.Label.Text)
         Assert.Equal({10.5, 12.0}, Enumerable.Range(0, Kurve.Points.Count).Select(Function(i) Kurve.Points(i).Y).ToArray())
+        Logge(Grafik, 13)
+        Assert.Equal(3, Kurve.Points.Count)
+
+        Using Fremd As New IO.FileStream(Datei, IO.FileMode.Create)
+            Dim Soap As New Runtime.Serialization.Formatters.Soap.SoapFormatter
+            Soap.Serialize(Fremd, New Collections.Specialized.StringCollection From {"O2"})
+        End Using
+        Beantworte(Sub() Klicke("Open"))
+        Assert.Throws(Of Runtime.Serialization.SerializationException)(Sub() Grafik.Button4.PerformClick())
     End Sub
 
     <Fact>
