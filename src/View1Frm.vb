@@ -48,7 +48,8 @@ Public Class View1Frm
         Dim sizeText As SizeF
         Dim Brush As SolidBrush = New SolidBrush(System.Drawing.Color.Black)
         Dim Display_x As Integer = 0
-        Dim Display_y As Integer = 0
+        ' Single, so the row pitch is not rounded on every row and 19 rows fit in each column.
+        Dim Display_y As Single = 0
 
         For i = 1 To 38
             sText = Kanaldaten(i).Bezeichnung & " : "
@@ -57,7 +58,7 @@ Public Class View1Frm
             sizeText = e.Graphics.MeasureString(sAnzeige, Bezeichungsfont)
             e.Graphics.DrawString(sAnzeige, Bezeichungsfont, Brush, Display_x + Me.ClientSize.Width / 2 - sizeText.Width - 10, Display_y + 10)
 
-            ' Row pitch is a twentieth of the height, about 14 px at 273 px.
+            ' Row pitch is a twentieth of the height, 13.65 px at 273 px.
             Display_y = Display_y + Me.ClientSize.Height / 20
             ' A row that would cross the bottom edge moves to the top of the next column.
             If Display_y > Me.ClientSize.Height - Bezeichungsfont.Height - 10 Then

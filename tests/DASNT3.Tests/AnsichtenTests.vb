@@ -41,13 +41,13 @@ Public Class AnsichtenTests
 
     <Fact>
     Public Sub Uebersicht_ZeigtJedenKanalMitWert()
-        Dim Ansicht As New View1Frm With {.ClientSize = New Size(600, 300)}
+        Dim Ansicht As New View1Frm With {.ClientSize = New Size(600, 273)}
         Kanaldaten(EXT7Kanal).Anzeige = "0"
         Dim Vorher As Bitmap = Male(Ansicht, "View1Frm_Paint", Ansicht)
         Kanaldaten(EXT7Kanal).Anzeige = "88888"
         Dim Nachher As Bitmap = Male(Ansicht, "View1Frm_Paint", Ansicht)
 
-        Dim Unterschiede = From x In Enumerable.Range(0, 600) From y In Enumerable.Range(0, 300) Where Vorher.GetPixel(x, y) <> Nachher.GetPixel(x, y) Select x
+        Dim Unterschiede = From x In Enumerable.Range(0, 600) From y In Enumerable.Range(0, 273) Where Vorher.GetPixel(x, y) <> Nachher.GetPixel(x, y) Select x
         Assert.True(Unterschiede.Min() > 300, "EXT-7 steht in der rechten Spalte")
     End Sub
 
