@@ -29,13 +29,13 @@ Public Class VerbindungsFrm
         AutoChangeView = CheckBox10.Checked
         O2Reference = O2ReferenceComboBox.SelectedItem
         ' Grid row lfdnr - 1 holds channel lfdnr, so this relies on Load having added exactly 38
-        ' rows in channel order.
+        ' rows in channel order. A cleared cell holds DBNull, which Convert.ToString makes "".
         For lfdnr As Integer = 1 To 38
-            sText = DataGridView1.Rows(lfdnr - 1).Cells(1).Value
+            sText = Convert.ToString(DataGridView1.Rows(lfdnr - 1).Cells(1).Value)
             Kanaldaten(lfdnr).Bezeichnung = sText
-            sText = DataGridView1.Rows(lfdnr - 1).Cells(2).Value
+            sText = Convert.ToString(DataGridView1.Rows(lfdnr - 1).Cells(2).Value)
             Kanaldaten(lfdnr).Einheit = sText
-            sText = DataGridView1.Rows(lfdnr - 1).Cells(3).Value
+            sText = Convert.ToString(DataGridView1.Rows(lfdnr - 1).Cells(3).Value)
             ' Val reads only the leading number, so "12.5 ppm" becomes 12.5 and non-numeric text
             ' becomes 0.
             Kanaldaten(lfdnr).MaxWert = Val(sText)

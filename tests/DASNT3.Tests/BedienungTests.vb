@@ -23,6 +23,8 @@ Public Class BedienungTests
                   Dialog.DataGridView1.Rows(0).Cells(1).Value = "Oxygen"
                   Dialog.DataGridView1.Rows(0).Cells(2).Value = "Vol"
                   Dialog.DataGridView1.Rows(0).Cells(3).Value = "25"
+                  ' A cell that the user clears holds DBNull in the grid of .NET Framework.
+                  Dialog.DataGridView1.Rows(1).Cells(2).Value = DBNull.Value
                   Dialog.ColorDialog1.Color = Color.Orange
                   Beantworte(Sub() Klicke("OK"))
                   Rufe(Dialog, "DataGridView1_CellClick", Dialog.DataGridView1, New DataGridViewCellEventArgs(4, 0))
@@ -30,6 +32,7 @@ Public Class BedienungTests
                   Dialog.OK_Button.PerformClick()
               End Sub)
         Assert.Equal({"Oxygen", "Vol", "25", Color.Orange.ToArgb().ToString()}, {Kanaldaten(1).Bezeichnung, Kanaldaten(1).Einheit, Kanaldaten(1).MaxWert.ToString(), Kanaldaten(1).Farbe.ToArgb().ToString()})
+        Assert.Equal("", Kanaldaten(2).Einheit)
         Assert.True(Formulare.RawDataFrm.Visible)
 
         Setup(Sub(Dialog)
