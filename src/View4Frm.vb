@@ -575,7 +575,8 @@ Public Class View4Frm
         Dim i As Integer
         SeperateDateTime = ""
         For i = 0 To s.Length - 1
-            If s(i) = " " Then
+            ' Only the first space parts date from time; a later one, as before AM or PM, stays.
+            If s(i) = " " And i = s.IndexOf(" ") Then
                 SeperateDateTime &= MySep
             Else
                 SeperateDateTime &= s(i)

@@ -172,6 +172,8 @@ Public Class AnsichtenTests
         Grafik.Button2.PerformClick()
         Dim Xls As String = IO.Path.Combine(Ordner, "export.xls")
         Dim Csv As String = IO.Path.Combine(Ordner, "export.csv")
+        Dim Kultur As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-US")
         For Each Datei As String In {Xls, Csv}
             IO.File.Delete(Datei)
             ExportFilterIndex = If(Datei = Xls, 1, 2)
@@ -179,6 +181,7 @@ Public Class AnsichtenTests
             Beantworte(Sub() Klicke("Save"))
             Grafik.Button6.PerformClick()
         Next
+        Threading.Thread.CurrentThread.CurrentCulture = Kultur
 
         Dim Bytes() As Byte = IO.File.ReadAllBytes(Xls)
         Assert.Equal(New Byte() {&H9, &H8, &H8, 0}, Bytes.Take(4).ToArray())
@@ -191,6 +194,7 @@ Public Class AnsichtenTests
         Dim Zeilen() As String = IO.File.ReadAllLines(Csv)
         Assert.StartsWith("Date;Time;O2 [%];CO [ppm];Gastemp [°C]", Zeilen(0))
         Assert.EndsWith(";10.5;0;0;0;0;0;0;0", Zeilen(1))
+        Assert.Equal(10, Zeilen(1).Split(";"c).Length)
         Assert.EndsWith(";12.5;0;0;0;0;0;0;0", Zeilen.Last())
     End Sub
 End Class
