@@ -33,6 +33,7 @@ Public Class View1Frm
 
         'Den Farbverlauf zum Malen des Rechtecks verwenden.
         e.Graphics.FillRectangle(lgBrush1, RectF)
+        lgBrush1.Dispose()
 
         Dim i As Integer = 1
         Dim FontSize As Integer
@@ -66,7 +67,8 @@ Public Class View1Frm
                 Display_x = Display_x + Me.ClientSize.Width / 2
             End If
         Next
-
+        Anzeigefont.Dispose()
+        Brush.Dispose()
 
     End Sub
 

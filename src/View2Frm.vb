@@ -51,6 +51,7 @@ Public Class View2Frm
         x = h - (h / 20) - sizeString.Width
         y = w / 10
         DigitalClock1.DrawSegmentString(Anzeige, Anzeigefont, Brushes.Red, x, y)
+        Anzeigefont.Dispose()
 
         Text = Text & " " & Einheit
 
@@ -62,6 +63,7 @@ Public Class View2Frm
         x = h / 2 - (sizeString.Width / 2)
         y = w - (w / 4.5)
         e.Graphics.DrawString(Text, Bezeichungsfont, Brushes.White, x, y)
+        Bezeichungsfont.Dispose()
 
         'Kanalnummer zeichnen
 
@@ -76,6 +78,7 @@ Public Class View2Frm
         y = w / 30
 
         e.Graphics.DrawString(Text, KanalnummerFont, Brushes.Gray, x, y)
+        KanalnummerFont.Dispose()
     End Sub
 
     Private Sub Button1_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Button1.Paint

@@ -26,9 +26,11 @@ Public Class View3Frm
 
     Private Sub View3Frm_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         Dim graph As Graphics = CreateGraphics()
+        graph.Dispose()
         Dim rec As New Rectangle(0, 0, Width, Height)
         Dim lbg As New Drawing2D.LinearGradientBrush(rec, Color.White, Color.Blue, Drawing2D.LinearGradientMode.Vertical)
         e.Graphics.FillRectangle(lbg, rec)
+        lbg.Dispose()
 
         Dim k As Integer = 10
         Dim fnt As New Font(Font.FontFamily, k, FontStyle.Regular, GraphicsUnit.Pixel)
@@ -72,6 +74,8 @@ Public Class View3Frm
             e.Graphics.DrawString(st, fntB, Brushes.White, x + s / 2 - w / 2, y)
             x += s
         Next
+        fnt.Dispose()
+        fntB.Dispose()
 
         Dim BalkenBaseTop As Integer = 30
         Dim BalkenBaseDown As Integer = ClientSize.Height - 2 * vk - 70
@@ -106,11 +110,13 @@ Public Class View3Frm
             Dim vrec As Object = New Rectangle(vx, vy + vh - vo, vw, 2 * vs)
             e.Graphics.FillEllipse(lbg, vrec)
             e.Graphics.FillRectangle(lbg, vbar)
+            lbg.Dispose()
             ' The top ellipse is drawn last in solid colour so it covers the bar's top edge; the
             ' bottom ellipse is centred on the bar's base.
             Dim vrecTop As Object = New Rectangle(vx, vy - vs, vw, 2 * vs)
             Dim vbr As Brush = New SolidBrush(col)
             e.Graphics.FillEllipse(vbr, vrecTop)
+            vbr.Dispose()
         Next
     End Sub
 

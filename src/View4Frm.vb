@@ -191,6 +191,11 @@ Public Class View4Frm
 
         e.Graphics.FillRectangle(myBrushC, 0, myHeight - GroesseSymbole, myWidth, GroesseSymbole)
         e.Graphics.DrawRectangle(myPenC, 0, myHeight - GroesseSymbole, myWidth, GroesseSymbole)
+        myFont.Dispose()
+        myBrush.Dispose()
+        myPen.Dispose()
+        myBrushC.Dispose()
+        myPenC.Dispose()
 
     End Sub
 
@@ -359,6 +364,8 @@ Public Class View4Frm
         ' get actual selected time 
         Dim NewCenterX As Double
         Dim Index As Integer = HScrollBar1.Value
+        ' Clear empties the lists before the next data tick sets the scroll range again.
+        If Index >= Kanal1Datenliste.Count Then Exit Sub
 
         ' Kanal 1 Datenliste als kernliste
         NewCenterX = Kanal1Datenliste(Index).X

@@ -67,7 +67,7 @@ Public Class clsDigitalClock
     Public Function MeasureString(ByVal str As String, ByVal fnt As Font) As SizeF
 
         Dim ch As Char
-        Dim sizf As New SizeF(0, g.DpiX * fnt.SizeInPoints / 72)
+        Dim sizf As New SizeF(0, g.DpiY * fnt.SizeInPoints / 72)
 
         ' We scan through the string, checking for digits or dots.
         For Each ch In str
@@ -109,7 +109,9 @@ Public Class clsDigitalClock
         Dim br As New SolidBrush(Color.Black)
         ' The rectangle is inset 5 pixels on every side, so a 200 by 100 area gives a 190 by 90
         ' rectangle with 10 pixel corners.
-        g.FillRegion(br, GetRoundedRect(New Rectangle(5, 5, aSize.Width - 10, aSize.Height - 10), 10))
+        Dim Rahmen As Region = GetRoundedRect(New Rectangle(5, 5, aSize.Width - 10, aSize.Height - 10), 10)
+        g.FillRegion(br, Rahmen)
+        Rahmen.Dispose()
         br.Dispose()
     End Sub
 
@@ -210,7 +212,8 @@ Public Class clsDigitalClock
         End With
 
         ' Return a region based on the path.
-        Return New Region(RoundRect)
+        GetRoundedRect = New Region(RoundRect)
+        RoundRect.Dispose()
     End Function
 
 End Class
