@@ -583,7 +583,7 @@ Public Class View4Frm
         SeperateDateTime = ""
         For i = 0 To s.Length - 1
             ' Only the first space parts date from time; a later one, as before AM or PM, stays.
-            If s(i) = " " And i = s.IndexOf(" ") Then
+            If i = s.IndexOf(" ") Then
                 SeperateDateTime &= MySep
             Else
                 SeperateDateTime &= s(i)
