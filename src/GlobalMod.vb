@@ -24,8 +24,8 @@ Module GlobalMod
 	Private Const subkey As String = "DASNT3"
 	Private Const keyName As String = userRoot & "\Software\belrorel\" & subkey
 
-	Public DASFileExtension = "DAS files (*.das)|*.das"
-	Public ExportFileExtensions = "Excel XLS-File (*.XLS)|*.xls|Text CSV-File (*.CSV)|*.csv"
+	Public DASFileExtension = txtFileFilter & " (*.das)|*.das"
+	Public ExportFileExtensions = txtExportXLSFilter & " (*.XLS)|*.xls|" & txtExportCSVFilter & " (*.CSV)|*.csv"
 
 	' Multilingualism
 	Public Const txtVersionsNummer As String = "3.05"

@@ -62,18 +62,18 @@ Public Class MainFrm
     End Sub
 
     Private Sub MainFrm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Me.Text = "DAS NT 3.05"
+        Me.Text = "DAS NT " & txtVersionsNummer
         ErzeugeDefaultDatei()
 
-        DateiToolStripMenuItem.Text = "File"
-        VerbindungseinstellungenToolStripMenuItem.Text = "Setup"
-        BeendenToolStripMenuItem.Text = "Quit"
-        AnsichtToolStripMenuItem.Text = "View"
+        DateiToolStripMenuItem.Text = txtDatei
+        VerbindungseinstellungenToolStripMenuItem.Text = txtVerbindungseinstellungen
+        BeendenToolStripMenuItem.Text = txtBeenden
+        AnsichtToolStripMenuItem.Text = txtMenuView
 
-        View1ToolStripMenuItem.Text = "Overview"
-        View2ToolStripMenuItem.Text = "Giant display"
-        View3ToolStripMenuItem.Text = "Bargraph"
-        View4ToolStripMenuItem.Text = "Process"
+        View1ToolStripMenuItem.Text = txtView1
+        View2ToolStripMenuItem.Text = txtView2
+        View3ToolStripMenuItem.Text = txtView3
+        View4ToolStripMenuItem.Text = txtView4
 
         LeseIni()
         ' Must run before the channel menus are built, because CreateChannelMenu reads Kanaldaten
@@ -108,12 +108,12 @@ Public Class MainFrm
 
 
         'Add the Window Help menu.
-        Dim menuHelp As New ToolStripMenuItem("Help")
+        Dim menuHelp As New ToolStripMenuItem(txtMenuHilfe)
         Dim itemHelpInfo As New _
-                    ToolStripMenuItem("Info", Nothing, _
+                    ToolStripMenuItem(txtMenuInfo, Nothing, _
                     AddressOf WindowInfoMenu_Click)
         Dim itemHelpShowHelp As New _
-        ToolStripMenuItem("Show Help", Nothing, _
+        ToolStripMenuItem(txtMenuHilfeAnzeigen, Nothing, _
         AddressOf WindowShowHelp_Click)
         menuHelp.DropDownItems.Add(itemHelpInfo)
         menuHelp.DropDownItems.Add(itemHelpShowHelp)
@@ -126,7 +126,7 @@ Public Class MainFrm
     End Sub
     Private Sub CreateChannelMenu(ByVal ChannelIndex As Integer)
         ' Create the menu holding which channel to be displayed
-        Dim TxtChnr As String = "Ch" + ChannelIndex.ToString
+        Dim TxtChnr As String = txtMenuChannel + ChannelIndex.ToString
 
         Dim menuChannels As New ToolStripMenuItem(TxtChnr)
         Dim MenuChannelItems As ToolStripMenuItem
@@ -144,7 +144,7 @@ Public Class MainFrm
             menuChannels.DropDownItems.Add(MenuChannelItems)
         Next
 
-        menuChannels.Name = "Ch" + ChannelIndex.ToString
+        menuChannels.Name = TxtChnr
         menuChannels.Tag = ChannelIndex
         MenuStrip1.Items.Add(menuChannels)
     End Sub
@@ -298,7 +298,7 @@ Public Class MainFrm
 
         ' The help PDF must sit next to the executable. The "open" verb hands it to the associated
         ' viewer.
-        HelpPath = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(Application.ExecutablePath), "DASNT3ENG.PDF")
+        HelpPath = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(Application.ExecutablePath), txtPDFHelpfile)
         ProcHelp.StartInfo.FileName = HelpPath
         ProcHelp.StartInfo.Verb = "open"
         ProcHelp.StartInfo.WindowStyle = ProcessWindowStyle.Normal

@@ -10,9 +10,6 @@ Imports System.Runtime.Serialization.Formatters.Binary
 ''' </summary>
 Public Class VerbindungsFrm
 
-    'Parameters
-    Dim sNummer, sBezeichnung, sEinheit, sMaximalWert, sFarbe As String
-
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
 
         Dim sText As String
@@ -80,31 +77,31 @@ Public Class VerbindungsFrm
         Dim Col As System.Windows.Forms.DataGridViewButtonColumn
         Dim lfdNr As Integer
 
-        Me.Text = "Setup"
-        OK_Button.Text = "OK"
-        Cancel_Button.Text = "Cancel"
-        Label1.Text = "COM port : "
-        Label2.Text = "O2 Reference : "
-        Button1.Text = "Set to default"
-        CheckBox1.Text = "with NO2 calculation (instruments without NO2-sensor)"
+        Me.Text = txtVerbindungseinstellungen
+        OK_Button.Text = txtOK
+        Cancel_Button.Text = txtAbbrechen
+        Label1.Text = txtCOMPort
+        Label2.Text = txtO2Bezug
+        Button1.Text = txtVoreinstellung
+        CheckBox1.Text = txtNO2Calculation
         CheckBox1.Checked = NO2Calculated
-        CheckBox2.Text = "Temperature conversation °C->°F"
+        CheckBox2.Text = txtFahrenheit
         CheckBox2.Checked = CelsiusToFahrenheit
-        CheckBox3.Text = "ASCII-Mode"
+        CheckBox3.Text = txtASCIIMode
         CheckBox3.Checked = ReceiveASCIIMode
-        CheckBox4.Text = "Show Debugwindow"
+        CheckBox4.Text = txtShowDebugOutput
         CheckBox4.Checked = ShowDebugOutput
-        CheckBox5.Text = "Demonstration mode"
+        CheckBox5.Text = txtDemoMode
         CheckBox5.Checked = DemoMode
-        CheckBox6.Text = "Show Symbols"
+        CheckBox6.Text = txtGrphSymbols
         CheckBox6.Checked = GrphSymbols
-        CheckBox7.Text = "Show Legend"
+        CheckBox7.Text = txtGrphLegend
         CheckBox7.Checked = GrphLegend
-        CheckBox8.Text = "Smoothing"
+        CheckBox8.Text = txtGrphSmoothing
         CheckBox8.Checked = GrphSmoothing
-        CheckBox9.Text = "Mean value"
+        CheckBox9.Text = txtMeanValue
         CheckBox9.Checked = MeanValue
-        CheckBox10.Text = "Change views"
+        CheckBox10.Text = txtAnsichtWechseln
         CheckBox10.Checked = AutoChangeView
 
         O2ReferenceComboBox.Items.Clear()
@@ -151,21 +148,15 @@ Public Class VerbindungsFrm
         End If
         SerialPortCombo.EndUpdate()
 
-        sNummer = "Number"
-        sBezeichnung = "Description"
-        sEinheit = "Unit"
-        sMaximalWert = "Max. value"
-        sFarbe = "Color"
-
         DataGridView1.RowHeadersVisible = False
         ' Later code addresses cells by index: 1 name, 2 unit, 3 maximum, 4 colour.
         DataGridView1.Columns.Clear()
-        DataGridView1.Columns.Add(sNummer, sNummer)
-        DataGridView1.Columns.Add(sBezeichnung, sBezeichnung)
-        DataGridView1.Columns.Add(sEinheit, sEinheit)
-        DataGridView1.Columns.Add(sMaximalWert, sMaximalWert)
+        DataGridView1.Columns.Add(txtNummer, txtNummer)
+        DataGridView1.Columns.Add(txtBezeichnung, txtBezeichnung)
+        DataGridView1.Columns.Add(txtEinheit, txtEinheit)
+        DataGridView1.Columns.Add(txtMaximalwert, txtMaximalwert)
         Col = New System.Windows.Forms.DataGridViewButtonColumn
-        Col.Name = sFarbe
+        Col.Name = txtFarbe
         DataGridView1.Columns.Add(Col)
 
         For lfdnr = 1 To 38
@@ -183,7 +174,7 @@ Public Class VerbindungsFrm
 
     Private Sub DataGridView1_CellClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellClick
         ' RowIndex -1 is the header row, which is skipped.
-        If e.RowIndex >= 0 AndAlso DataGridView1.Columns(e.ColumnIndex).Name = sFarbe Then
+        If e.RowIndex >= 0 AndAlso DataGridView1.Columns(e.ColumnIndex).Name = txtFarbe Then
             ' Clearing the current cell stops the selection colour from hiding the new BackColor.
             DataGridView1.CurrentCell = Nothing
             If ColorDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then

@@ -44,17 +44,17 @@ Public Class View4Frm
 
     Private Sub View4Frm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        Button1.Text = "Start"
-        Button2.Text = "Stop"
-        Button5.Text = "Clear"
-        Button4.Text = "Load"
-        Button3.Text = "Save"
-        Button6.Text = "Export"
+        Button1.Text = txtGrphStart
+        Button2.Text = txtGrphStop
+        Button5.Text = txtGrphClear
+        Button4.Text = txtGrphLoad
+        Button3.Text = txtGrphSave
+        Button6.Text = txtGrphExport
 
-        Label1.Text = "Y-Axis:"
+        Label1.Text = txtYAchse & ":"
         ComboBox1.Items.Clear()
         For i = 1 To 8
-            ComboBox1.Items.Add("Ch " & i.ToString)
+            ComboBox1.Items.Add(txtMenuChannel & " " & i.ToString)
         Next
         ComboBox1.SelectedIndex = 0
 
@@ -71,7 +71,7 @@ Public Class View4Frm
 
         ' Set the titles
         MyPane.Title.Text = ""
-        MyPane.XAxis.Title.Text = "Time"
+        MyPane.XAxis.Title.Text = txtXAchse
         MyPane.YAxis.Title.Text = ""
 
         ' X axis as date
@@ -163,7 +163,7 @@ Public Class View4Frm
         Else
             strBez = "OFF"
         End If
-        myText = "Ch " & n.ToString & " " & strBez & "               "
+        myText = txtMenuChannel & " " & n.ToString & " " & strBez & "               "
         If (e.Graphics.MeasureString(myText, myFont).Width > e.ClipRectangle.Width - 10) Then
             myText = myText.Substring(0, 10) & "..."
         End If
@@ -603,7 +603,7 @@ Public Class View4Frm
         Dim Datum As DateTime
         Dim CSVString As String
 
-        Dim CSVKopfString As String = "Date" & MySep & "Time" & MySep & AnzeigeKanaldaten(1).Bezeichnung & " [" & AnzeigeKanaldaten(1).Einheit & "]" & MySep & AnzeigeKanaldaten(2).Bezeichnung & " [" & AnzeigeKanaldaten(2).Einheit & "]" & MySep & AnzeigeKanaldaten(3).Bezeichnung & " [" & AnzeigeKanaldaten(3).Einheit & "]" & MySep & AnzeigeKanaldaten(4).Bezeichnung & " [" & AnzeigeKanaldaten(4).Einheit & "]" & MySep & AnzeigeKanaldaten(5).Bezeichnung & " [" & AnzeigeKanaldaten(5).Einheit & "]" & MySep & AnzeigeKanaldaten(6).Bezeichnung & " [" & AnzeigeKanaldaten(6).Einheit & "]" & MySep & AnzeigeKanaldaten(7).Bezeichnung & " [" & AnzeigeKanaldaten(7).Einheit & "]" & MySep & AnzeigeKanaldaten(8).Bezeichnung & " [" & AnzeigeKanaldaten(8).Einheit & "]"
+        Dim CSVKopfString As String = txtDatum & MySep & txtUhrzeit & MySep & AnzeigeKanaldaten(1).Bezeichnung & " [" & AnzeigeKanaldaten(1).Einheit & "]" & MySep & AnzeigeKanaldaten(2).Bezeichnung & " [" & AnzeigeKanaldaten(2).Einheit & "]" & MySep & AnzeigeKanaldaten(3).Bezeichnung & " [" & AnzeigeKanaldaten(3).Einheit & "]" & MySep & AnzeigeKanaldaten(4).Bezeichnung & " [" & AnzeigeKanaldaten(4).Einheit & "]" & MySep & AnzeigeKanaldaten(5).Bezeichnung & " [" & AnzeigeKanaldaten(5).Einheit & "]" & MySep & AnzeigeKanaldaten(6).Bezeichnung & " [" & AnzeigeKanaldaten(6).Einheit & "]" & MySep & AnzeigeKanaldaten(7).Bezeichnung & " [" & AnzeigeKanaldaten(7).Einheit & "]" & MySep & AnzeigeKanaldaten(8).Bezeichnung & " [" & AnzeigeKanaldaten(8).Einheit & "]"
 
         Dim sw As New StreamWriter(aFilename)
         sw.WriteLine(CSVKopfString)
@@ -652,8 +652,8 @@ Public Class View4Frm
 
 
         OpenXLS(aFilename)
-        XLSWriteCellLabel(0, 0, "Date")
-        XLSWriteCellLabel(1, 0, "Time")
+        XLSWriteCellLabel(0, 0, txtDatum)
+        XLSWriteCellLabel(1, 0, txtUhrzeit)
 
         Dim KopfString As String
 
@@ -717,28 +717,28 @@ Public Class View4Frm
         For Each item In menuStrip.Items
 
             If item.Tag = "copy" Then
-                item.Text = "Copy"
+                item.Text = txtGrphCopy
             End If
             If item.Tag = "page_setup" Then
-                item.Text = "Page Setup..."
+                item.Text = txtGrphPageSetup
             End If
             If item.Tag = "print" Then
-                item.Text = "Print..."
+                item.Text = txtGrphPrint
             End If
             If item.Tag = "save_as" Then
-                item.Text = "Save Image As..."
+                item.Text = txtGrphSaveAs
             End If
             If item.Tag = "set_default" Then
-                item.Text = "Set Scale to Default"
+                item.Text = txtGrphSetDefault
             End If
             If item.Tag = "show_val" Then
-                item.Text = "Show Point Values"
+                item.Text = txtGrphShowVal
             End If
             If item.Tag = "undo_all" Then
-                item.Text = "Undo All Zoom/Pan"
+                item.Text = txtGrphUndoAll
             End If
             If item.Tag = "unzoom" Then
-                item.Text = "UnZoom/UnPan"
+                item.Text = txtGrphUnzoom
             End If
 
 
@@ -818,7 +818,7 @@ Public Class View4Frm
         Else
             strBez = "OFF"
         End If
-        e.Graphics.DrawString("Ch " & n.ToString & " " & strBez, myFont, myBrush, 3, 3)
+        e.Graphics.DrawString(txtMenuChannel & " " & n.ToString & " " & strBez, myFont, myBrush, 3, 3)
         e.Graphics.DrawString(AnzeigeKanaldaten(n).Bezeichnung, myFont, Brushes.Black, 3, 12)
         e.Graphics.DrawString(AnzeigeKanaldaten(n).Anzeige & " " & AnzeigeKanaldaten(n).Einheit, myFont, Brushes.Black, 3, 21)
 
