@@ -467,7 +467,7 @@ Module GlobalMod
 			ExportFilterIndex = CInt(Registry.GetValue(keyName, "ExportFilterIndex", 1))
 			COMPortReadBufferSize = CInt(Registry.GetValue(keyName, "ReadBufferSize", 2048))
 			COMPortReadTimeOut = CInt(Registry.GetValue(keyName, "ReadTimeOut", 500))
-			COMPortReceivedBytesThreshold = CInt(Registry.GetValue(keyName, "ReceivedBytesThreshold", NO2Kanal))
+			COMPortReceivedBytesThreshold = CInt(Registry.GetValue(keyName, "ReceivedBytesThreshold", 10))
 			' These value names must match the list in SchreibeIni exactly, or saved channel
 			' settings are written under one name and read under another.
 			LeseKanal(O2Kanal, "O2%Channel")

@@ -30,9 +30,9 @@ Public Class MainFrm
             SerialPort1.PortName = COMPort
 
             If ReceiveASCIIMode = True Then
-                SerialPort1.BaudRate = 9600
+                SerialPort1.BaudRate = BaudrateASCII
             Else
-                SerialPort1.BaudRate = 1200
+                SerialPort1.BaudRate = BaudrateBinaer
                 SerialPort1.ReadBufferSize = COMPortReadBufferSize
                 SerialPort1.ReadTimeout = COMPortReadTimeOut
                 SerialPort1.ReceivedBytesThreshold = COMPortReceivedBytesThreshold
@@ -102,7 +102,7 @@ Public Class MainFrm
 
         Dim i As Integer
         'Create menus for 8 channels
-        For i = 1 To 8
+        For i = 1 To MaxAnzeigeKanal
             CreateChannelMenu(i)
         Next
 
@@ -132,7 +132,7 @@ Public Class MainFrm
         Dim MenuChannelItems As ToolStripMenuItem
         Dim ChannelNr As Integer
 
-        For ChannelNr = 1 To 38
+        For ChannelNr = 1 To MaxKanal
             ' Every slot menu lists all 38 measured values. Tag holds the value number and the
             ' owner's Tag holds the slot number.
             MenuChannelItems = New ToolStripMenuItem(Kanaldaten(ChannelNr).Bezeichnung + " " + Kanaldaten(ChannelNr).Einheit, Nothing, AddressOf WindowNewMenu_Click)

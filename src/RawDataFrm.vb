@@ -249,7 +249,7 @@ Public Class RawDataFrm
         ' die Hex-Daten sind verfügbar aber noch in einem ASCII String
         ' der auch in sich lückenhaft ist.
 
-        For n = 0 To 38
+        For n = StatusKanal To MaxKanal
             ' Any failure in this block, including an empty field, sends the channel to
             ' SetzeKanalUngueltig. Four hex digits give 0 to 65535 with no sign; "00D2" gives 210.
             Try
@@ -344,7 +344,7 @@ Public Class RawDataFrm
     Private Sub DatenAuswertenASCII()
         Dim n As Integer
 
-        For n = 0 To 38
+        For n = StatusKanal To MaxKanal
 
             ' Fehler sind relativ häufig, deshalb muss der Try-Catch
             ' fast für jede Zeile eingefügt werden, wenn man den Rest
@@ -765,7 +765,7 @@ Public Class RawDataFrm
 
     Private Sub BerechneKanal13()
         If Kanaldaten(2).Gueltig Then
-            Kanaldaten(13).Numerisch = Math.Round(Kanaldaten(2).Numerisch * 1.25)
+            Kanaldaten(13).Numerisch = Math.Round(Kanaldaten(2).Numerisch * COMGFaktor)
             Kanaldaten(13).Gueltig = True
         Else
             Kanaldaten(13).Numerisch = 0
@@ -785,7 +785,7 @@ Public Class RawDataFrm
             Kanaldaten(14).Numerisch = 0
             Kanaldaten(14).Gueltig = False
         Else
-            Kanaldaten(14).Numerisch = CInt(Kanaldaten(2).Numerisch * 1.25 * ((21.0 - O2Reference) / (21.0 - Kanaldaten(1).AnzeigeNumerisch)))
+            Kanaldaten(14).Numerisch = CInt(Kanaldaten(2).Numerisch * COMGFaktor * ((21.0 - O2Reference) / (21.0 - Kanaldaten(1).AnzeigeNumerisch)))
             Kanaldaten(14).Gueltig = True
         End If
 
@@ -816,7 +816,7 @@ Public Class RawDataFrm
     Private Sub BerechneKanal16()
         If Kanaldaten(8).Gueltig = True Then
             ' 100 gives 134 (133.954 rounded).
-            Kanaldaten(16).Numerisch = Math.Round(Kanaldaten(8).Numerisch * 1.33954)
+            Kanaldaten(16).Numerisch = Math.Round(Kanaldaten(8).Numerisch * NOMGFaktor)
             Kanaldaten(16).Gueltig = True
         Else
             Kanaldaten(16).Numerisch = 0
@@ -833,7 +833,7 @@ Public Class RawDataFrm
             Kanaldaten(17).Numerisch = 0
             Kanaldaten(17).Gueltig = False
         Else
-            Kanaldaten(17).Numerisch = Math.Round(Kanaldaten(8).Numerisch * 1.33954 * ((21.0 - O2Reference) / (21.0 - Kanaldaten(1).AnzeigeNumerisch)))
+            Kanaldaten(17).Numerisch = Math.Round(Kanaldaten(8).Numerisch * NOMGFaktor * ((21.0 - O2Reference) / (21.0 - Kanaldaten(1).AnzeigeNumerisch)))
             Kanaldaten(17).Gueltig = True
         End If
 
@@ -860,7 +860,7 @@ Public Class RawDataFrm
     Private Sub BerechneKanal19()
         If Kanaldaten(10).Gueltig = True Then
             ' 100 gives 205.
-            Kanaldaten(19).Numerisch = CInt(Kanaldaten(10).Numerisch * 2.05)
+            Kanaldaten(19).Numerisch = CInt(Kanaldaten(10).Numerisch * NO2MGFaktor)
             Kanaldaten(19).Gueltig = True
         Else
             Kanaldaten(19).Numerisch = 0
@@ -877,7 +877,7 @@ Public Class RawDataFrm
             Kanaldaten(20).Numerisch = 0
             Kanaldaten(20).Gueltig = False
         Else
-            Kanaldaten(20).Numerisch = Math.Round(Kanaldaten(10).Numerisch * 2.05 * ((21.0 - O2Reference) / (21.0 - Kanaldaten(1).AnzeigeNumerisch)))
+            Kanaldaten(20).Numerisch = Math.Round(Kanaldaten(10).Numerisch * NO2MGFaktor * ((21.0 - O2Reference) / (21.0 - Kanaldaten(1).AnzeigeNumerisch)))
             Kanaldaten(20).Gueltig = True
         End If
 
@@ -918,7 +918,7 @@ Public Class RawDataFrm
 
     Private Sub BerechneKanal23()
         If Kanaldaten(8).Gueltig = True Or Kanaldaten(10).Gueltig = True Then
-            Kanaldaten(23).Numerisch = Math.Round((Kanaldaten(8).Numerisch + Kanaldaten(10).Numerisch) * 2.0503)
+            Kanaldaten(23).Numerisch = Math.Round((Kanaldaten(8).Numerisch + Kanaldaten(10).Numerisch) * NOXMGFaktor)
             Kanaldaten(23).Gueltig = True
         Else
             Kanaldaten(23).Numerisch = 0
@@ -951,7 +951,7 @@ Public Class RawDataFrm
             Kanaldaten(25).Numerisch = 0
             Kanaldaten(25).Gueltig = False
         Else
-            Kanaldaten(25).Numerisch = Math.Round((Kanaldaten(8).Numerisch + Kanaldaten(10).Numerisch) * 2.0503 * ((21.0 - O2Reference) / (21.0 - Kanaldaten(1).AnzeigeNumerisch)))
+            Kanaldaten(25).Numerisch = Math.Round((Kanaldaten(8).Numerisch + Kanaldaten(10).Numerisch) * NOXMGFaktor * ((21.0 - O2Reference) / (21.0 - Kanaldaten(1).AnzeigeNumerisch)))
             Kanaldaten(25).Gueltig = True
         End If
 
@@ -966,7 +966,7 @@ Public Class RawDataFrm
             Kanaldaten(26).Gueltig = False
         Else
             ' 100 gives 293 (292.6 rounded).
-            Kanaldaten(26).Numerisch = Math.Round(Kanaldaten(9).Numerisch * 2.926)
+            Kanaldaten(26).Numerisch = Math.Round(Kanaldaten(9).Numerisch * SO2MGFaktor)
             Kanaldaten(26).Gueltig = True
         End If
 
@@ -980,7 +980,7 @@ Public Class RawDataFrm
             Kanaldaten(27).Numerisch = 0
             Kanaldaten(27).Gueltig = False
         Else
-            Kanaldaten(27).Numerisch = Math.Round(Kanaldaten(9).Numerisch * 2.926 * ((21.0 - O2Reference) / (21.0 - Kanaldaten(1).AnzeigeNumerisch)))
+            Kanaldaten(27).Numerisch = Math.Round(Kanaldaten(9).Numerisch * SO2MGFaktor * ((21.0 - O2Reference) / (21.0 - Kanaldaten(1).AnzeigeNumerisch)))
             Kanaldaten(27).Gueltig = True
         End If
 
@@ -1008,7 +1008,7 @@ Public Class RawDataFrm
             Kanaldaten(29).Numerisch = 0
             Kanaldaten(29).Gueltig = False
         Else
-            Kanaldaten(29).Numerisch = Math.Round(Kanaldaten(11).Numerisch * 2.01)
+            Kanaldaten(29).Numerisch = Math.Round(Kanaldaten(11).Numerisch * CXHYMGFaktor)
             Kanaldaten(29).Gueltig = True
         End If
 
@@ -1022,7 +1022,7 @@ Public Class RawDataFrm
             Kanaldaten(30).Numerisch = 0
             Kanaldaten(30).Gueltig = False
         Else
-            Kanaldaten(30).Numerisch = Math.Round(Kanaldaten(11).Numerisch * 2.01 * (21.0 - O2Reference) / (21.0 - Kanaldaten(1).AnzeigeNumerisch))
+            Kanaldaten(30).Numerisch = Math.Round(Kanaldaten(11).Numerisch * CXHYMGFaktor * (21.0 - O2Reference) / (21.0 - Kanaldaten(1).AnzeigeNumerisch))
             Kanaldaten(30).Gueltig = True
         End If
 
@@ -1184,7 +1184,7 @@ Public Class RawDataFrm
 
         ' jetzt werden die 8 Kanäle für die Schnellanzeige übertragen
 
-        For zeile = 1 To 8
+        For zeile = 1 To MaxAnzeigeKanal
             ' Anzeigekanal maps quick-display slots 1 to 8 to channel numbers. The copy runs after
             ' the grid loop, so it picks up this pass's values.
             Kanal = Anzeigekanal(zeile)

@@ -27,7 +27,7 @@ Public Class VerbindungsFrm
         O2Reference = O2ReferenceComboBox.SelectedItem
         ' Grid row lfdnr - 1 holds channel lfdnr, so this relies on Load having added exactly 38
         ' rows in channel order. A cleared cell holds DBNull, which Convert.ToString makes "".
-        For lfdnr As Integer = 1 To 38
+        For lfdnr As Integer = 1 To MaxKanal
             sText = Convert.ToString(DataGridView1.Rows(lfdnr - 1).Cells(1).Value)
             Kanaldaten(lfdnr).Bezeichnung = sText
             sText = Convert.ToString(DataGridView1.Rows(lfdnr - 1).Cells(2).Value)
@@ -105,10 +105,10 @@ Public Class VerbindungsFrm
         CheckBox10.Checked = AutoChangeView
 
         O2ReferenceComboBox.Items.Clear()
-        For lfdNr = 0 To 20
+        For lfdNr = 0 To MaxO2Reference
             O2ReferenceComboBox.Items.Add(lfdNr.ToString)
         Next
-        For lfdNr = 0 To 20
+        For lfdNr = 0 To MaxO2Reference
             ' If no item equals O2Reference.ToString, nothing is selected.
             If O2ReferenceComboBox.Items(lfdNr) = O2Reference.ToString Then
                 O2ReferenceComboBox.SelectedIndex = lfdNr
@@ -159,7 +159,7 @@ Public Class VerbindungsFrm
         Col.Name = txtFarbe
         DataGridView1.Columns.Add(Col)
 
-        For lfdnr = 1 To 38
+        For lfdnr = 1 To MaxKanal
             DataGridView1.Rows.Add(lfdnr, Kanaldaten(lfdnr).Bezeichnung, Kanaldaten(lfdnr).Einheit, Kanaldaten(lfdnr).MaxWert)
             DataGridView1.Rows(lfdnr - 1).Cells(4).Style.BackColor = Kanaldaten(lfdnr).Farbe
         Next
@@ -188,7 +188,7 @@ Public Class VerbindungsFrm
     ''' </summary>
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim lfdNr As Integer
-        For lfdNr = 1 To 38
+        For lfdNr = 1 To MaxKanal
             DataGridView1.Rows(lfdNr - 1).Cells(1).Value = LeseDefaultBezeichnung(lfdNr)
             DataGridView1.Rows(lfdNr - 1).Cells(2).Value = LeseDefaultEinheit(lfdNr)
             DataGridView1.Rows(lfdNr - 1).Cells(3).Value = LeseDefaultMaxWert(lfdNr)

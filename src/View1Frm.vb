@@ -52,7 +52,7 @@ Public Class View1Frm
         ' Single, so the row pitch is not rounded on every row and 19 rows fit in each column.
         Dim Display_y As Single = 0
 
-        For i = 1 To 38
+        For i = 1 To MaxKanal
             sText = Kanaldaten(i).Bezeichnung & " : "
             sAnzeige = Kanaldaten(i).Anzeige & " " & Kanaldaten(i).Einheit
             e.Graphics.DrawString(sText, Bezeichungsfont, Brush, Display_x + 10, Display_y + 10)

@@ -44,7 +44,7 @@ Public Class View3Frm
         Dim x As Integer = 0
         Dim y As Integer = 5
         ' Channels are read at indexes 1 to 8, so AnzeigeKanaldaten must accept all of them.
-        For m As Integer = 1 To 8
+        For m As Integer = 1 To MaxAnzeigeKanal
             Dim st As String = "Max : " & AnzeigeKanaldaten(m).MaxWert.ToString
             Dim w As Integer = e.Graphics.MeasureString(st, fnt).Width
             e.Graphics.DrawString(st, fnt, Brushes.Black, x + s / 2 - w / 2, y)
@@ -53,7 +53,7 @@ Public Class View3Frm
 
         x = 0
         y = ClientSize.Height - 2 * fntB.Height - 10
-        For n As Integer = 1 To 8
+        For n As Integer = 1 To MaxAnzeigeKanal
             Dim st As String = AnzeigeKanaldaten(n).Bezeichnung
             Dim w As Integer = e.Graphics.MeasureString(st, fntB).Width
             ' Only names longer than 6 characters are shortened, so a short name still wider than
@@ -66,7 +66,7 @@ Public Class View3Frm
 
         x = 0
         y = ClientSize.Height - fntB.Height - 5
-        For n As Integer = 1 To 8
+        For n As Integer = 1 To MaxAnzeigeKanal
             Dim st As String = AnzeigeKanaldaten(n).Anzeige & " " & AnzeigeKanaldaten(n).Einheit
             Dim w As Integer = e.Graphics.MeasureString(st, fntB).Width
             If w > s - 10 AndAlso st.Length > 6 Then st = st.Substring(0, 6) & "..."
@@ -79,7 +79,7 @@ Public Class View3Frm
 
         Dim BalkenBaseTop As Integer = 30
         Dim BalkenBaseDown As Integer = ClientSize.Height - 2 * vk - 70
-        For k = 1 To 8
+        For k = 1 To MaxAnzeigeKanal
             Dim w, m As Integer
             w = AnzeigeKanaldaten(k).AnzeigeNumerisch
             m = AnzeigeKanaldaten(k).MaxWert

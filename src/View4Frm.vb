@@ -21,12 +21,12 @@ Public Class View4Frm
     Dim myCurve7 As LineItem
     Dim myCurve8 As LineItem
 
-    Dim AlteKanalDatenBezeichnung(8) As String
-    Dim AlteKanalDatenFarbe(8) As Color
-    Dim AlteKanalDatenEinheit(8) As String
-    Dim AlteKanalDatenMaxWert(8) As Integer
+    Dim AlteKanalDatenBezeichnung(MaxAnzeigeKanal) As String
+    Dim AlteKanalDatenFarbe(MaxAnzeigeKanal) As Color
+    Dim AlteKanalDatenEinheit(MaxAnzeigeKanal) As String
+    Dim AlteKanalDatenMaxWert(MaxAnzeigeKanal) As Integer
 
-    Dim KanalSichtbar(8) As Boolean
+    Dim KanalSichtbar(MaxAnzeigeKanal) As Boolean
 
     Dim Btn(9) As Button
 
@@ -53,7 +53,7 @@ Public Class View4Frm
 
         Label1.Text = txtYAchse & ":"
         ComboBox1.Items.Clear()
-        For i = 1 To 8
+        For i = 1 To MaxAnzeigeKanal
             ComboBox1.Items.Add(txtMenuChannel & " " & i.ToString)
         Next
         ComboBox1.SelectedIndex = 0
@@ -105,7 +105,7 @@ Public Class View4Frm
         MyPane.Legend.Fill = New Fill(Color.White)
         MyPane.Legend.IsVisible = False
 
-        For m As Integer = 1 To 8
+        For m As Integer = 1 To MaxAnzeigeKanal
             Btn(m) = New Button
             Btn(m).Name = "Btn" & m.ToString
             Btn(m).Text = ""
@@ -202,7 +202,7 @@ Public Class View4Frm
     Private Sub View4Frm_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Dim i As Integer
 
-        For i = 1 To 8
+        For i = 1 To MaxAnzeigeKanal
             If Btn(i) Is Nothing Then
                 Exit Sub
             End If
@@ -242,7 +242,7 @@ Public Class View4Frm
             mySymbol8 = SymbolType.None
         End If
 
-        For j As Integer = 1 To 8
+        For j As Integer = 1 To MaxAnzeigeKanal
             AlteKanalDatenBezeichnung(j) = AnzeigeKanaldaten(j).Bezeichnung
             AlteKanalDatenFarbe(j) = AnzeigeKanaldaten(j).Farbe
             AlteKanalDatenEinheit(j) = AnzeigeKanaldaten(j).Einheit
@@ -258,7 +258,7 @@ Public Class View4Frm
         myCurve7 = MyPane.AddCurve(AnzeigeKanaldaten(7).Bezeichnung & " " & AnzeigeKanaldaten(7).Einheit, Kanal7Datenliste, AnzeigeKanaldaten(7).Farbe, mySymbol7)
         myCurve8 = MyPane.AddCurve(AnzeigeKanaldaten(8).Bezeichnung & " " & AnzeigeKanaldaten(8).Einheit, Kanal8Datenliste, AnzeigeKanaldaten(8).Farbe, mySymbol8)
 
-        For m As Integer = 1 To 8
+        For m As Integer = 1 To MaxAnzeigeKanal
             KanalSichtbar(m) = True
         Next
 
@@ -306,7 +306,7 @@ Public Class View4Frm
         ZedGraphControl1.Invalidate()
 
         MainFrm.ToolStripStatusLabel1.Text = Kanal1Datenliste.Count.ToString
-        For m As Integer = 1 To 8
+        For m As Integer = 1 To MaxAnzeigeKanal
 
             If ((AnzeigeKanaldaten(m).Farbe <> AlteKanalDatenFarbe(m)) Or (AnzeigeKanaldaten(m).Einheit <> AlteKanalDatenEinheit(m)) Or (AnzeigeKanaldaten(m).MaxWert <> AlteKanalDatenMaxWert(m)) Or (AnzeigeKanaldaten(m).Bezeichnung <> AlteKanalDatenBezeichnung(m))) Then
 
@@ -317,7 +317,7 @@ Public Class View4Frm
 
         Next
 
-        For m As Integer = 1 To 8
+        For m As Integer = 1 To MaxAnzeigeKanal
             Btn(m).Invalidate()
         Next
 
@@ -657,7 +657,7 @@ Public Class View4Frm
 
         Dim KopfString As String
 
-        For m As Integer = 1 To 8
+        For m As Integer = 1 To MaxAnzeigeKanal
             KopfString = AnzeigeKanaldaten(m).Bezeichnung & " [" & AnzeigeKanaldaten(m).Einheit & "]"
             XLSWriteCellLabel(m + 1, 0, KopfString)
         Next
