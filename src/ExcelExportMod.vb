@@ -73,7 +73,7 @@ Module ExcelExportMod
     Public Sub XLSWriteCellNumber(ByVal acol As UShort, ByVal arow As UShort, ByVal avalue As Double)
 
         Dim CellNumBytes(9) As Byte
-        Dim sString(7) As Byte
+        Dim ValueBytes(7) As Byte
 
         CellNumBytes(0) = &H2
         CellNumBytes(1) = &H3
@@ -87,20 +87,20 @@ Module ExcelExportMod
         CellNumBytes(9) = 0
 
         'bytes are in reverse oder
-        sString = BitConverter.GetBytes(arow)
-        ' With little-endian BitConverter output, sString(1) is the high byte. For example, row 2
+        ValueBytes = BitConverter.GetBytes(arow)
+        ' With little-endian BitConverter output, ValueBytes(1) is the high byte. For example, row 2
         ' is stored as 00 02 here and swapped to 02 00 below.
-        CellNumBytes(4) = sString(1)
-        CellNumBytes(5) = sString(0)
-        sString = BitConverter.GetBytes(acol)
-        CellNumBytes(6) = sString(1)
-        CellNumBytes(7) = sString(0)
+        CellNumBytes(4) = ValueBytes(1)
+        CellNumBytes(5) = ValueBytes(0)
+        ValueBytes = BitConverter.GetBytes(acol)
+        CellNumBytes(6) = ValueBytes(1)
+        CellNumBytes(7) = ValueBytes(0)
         ChangeByteOrder(CellNumBytes)
         aExcelFileStream.Write(CellNumBytes, 0, 10)
         'writing double value
-        sString = BitConverter.GetBytes(avalue)
+        ValueBytes = BitConverter.GetBytes(avalue)
         ' BitConverter already gives the double low byte first, so it is written without a swap.
-        aExcelFileStream.Write(sString, 0, 8)
+        aExcelFileStream.Write(ValueBytes, 0, 8)
 
     End Sub
     '
@@ -111,7 +111,7 @@ Module ExcelExportMod
     Public Sub XLSWriteCellLabel(ByVal acol As UShort, ByVal arow As UShort, ByVal avalue As String)
 
         Dim CellTemp As Byte
-        Dim sString(80) As Byte
+        Dim ValueBytes(80) As Byte
         Dim CellLabelBytes(11) As Byte
 
         CellLabelBytes(0) = &H2
@@ -128,31 +128,31 @@ Module ExcelExportMod
         CellLabelBytes(11) = 0
 
         ' The length counts 8 fixed bytes plus one byte per character, so "ABC" gives 11.
-        sString = BitConverter.GetBytes(8 + avalue.Length)
-        CellLabelBytes(2) = sString(1)
-        CellLabelBytes(3) = sString(0)
-        sString = BitConverter.GetBytes(arow)
-        CellLabelBytes(4) = sString(1)
-        CellLabelBytes(5) = sString(0)
-        sString = BitConverter.GetBytes(acol)
-        CellLabelBytes(6) = sString(1)
-        CellLabelBytes(7) = sString(0)
+        ValueBytes = BitConverter.GetBytes(8 + avalue.Length)
+        CellLabelBytes(2) = ValueBytes(1)
+        CellLabelBytes(3) = ValueBytes(0)
+        ValueBytes = BitConverter.GetBytes(arow)
+        CellLabelBytes(4) = ValueBytes(1)
+        CellLabelBytes(5) = ValueBytes(0)
+        ValueBytes = BitConverter.GetBytes(acol)
+        CellLabelBytes(6) = ValueBytes(1)
+        CellLabelBytes(7) = ValueBytes(0)
 
-        sString = BitConverter.GetBytes(avalue.Length)
-        CellLabelBytes(10) = sString(1)
-        CellLabelBytes(11) = sString(0)
+        ValueBytes = BitConverter.GetBytes(avalue.Length)
+        CellLabelBytes(10) = ValueBytes(1)
+        CellLabelBytes(11) = ValueBytes(0)
 
         ChangeByteOrder(CellLabelBytes)
         aExcelFileStream.Write(CellLabelBytes, 0, 12)
 
         ' At least 80 bytes are allocated, but only avalue.Length of them are written.
-        ReDim sString(Math.Max(80, avalue.Length))
+        ReDim ValueBytes(Math.Max(80, avalue.Length))
 
         For i As Integer = 0 To avalue.Length - 1
             CellTemp = CByte(Asc(avalue.Chars(i)))
-            sString(i) = CellTemp
+            ValueBytes(i) = CellTemp
         Next
-        aExcelFileStream.Write(sString, 0, avalue.Length)
+        aExcelFileStream.Write(ValueBytes, 0, avalue.Length)
 
     End Sub
     Private Sub Test()

@@ -275,16 +275,16 @@ Public Class MainFrm
     ''' 592x373 with a 24 high menu and a 22 high status bar gives 592x327 at (0,24).
     ''' </summary>
     Private Sub GroesseAnpassen(ByRef aView As Form)
-        Dim GrV1 As Drawing.Size
-        Dim PV1 As Drawing.Point
+        Dim Groesse As Drawing.Size
+        Dim Position As Drawing.Point
 
-        GrV1.Width = Me.ClientSize.Width
-        GrV1.Height = Me.ClientSize.Height - StatusStrip1.Height - MenuStrip1.Height
+        Groesse.Width = Me.ClientSize.Width
+        Groesse.Height = Me.ClientSize.Height - StatusStrip1.Height - MenuStrip1.Height
 
-        aView.Size = GrV1
-        PV1.X = 0
-        PV1.Y = MenuStrip1.Height
-        aView.Location = PV1
+        aView.Size = Groesse
+        Position.X = 0
+        Position.Y = MenuStrip1.Height
+        aView.Location = Position
     End Sub
 
     Private Sub WindowInfoMenu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)

@@ -599,10 +599,10 @@ Public Class RawDataFrm
     End Sub
 
     ''' <summary>
-    ''' This left-pads with spaces up to Laenge; longer strings come back unchanged. L("7", 2) is "
-    ''' 7".
+    ''' This left-pads with spaces up to Laenge; longer strings come back unchanged.
+    ''' Auffuellen("7", 2) is " 7".
     ''' </summary>
-    Private Function L(ByVal s As String, ByVal Laenge As Integer) As String
+    Private Function Auffuellen(ByVal s As String, ByVal Laenge As Integer) As String
         Do
             If s.Length < Laenge Then s = " " + s Else Exit Do
         Loop
@@ -1162,9 +1162,9 @@ Public Class RawDataFrm
             Kanaldaten(zeile).Anzeige = Kanaldaten(zeile).Anzeige.Replace(",", ".")
 
 
-            DataRow = New String(7) {L(zeile.ToString, 2), L(Kanaldaten(zeile).Hextext, 4) + "h ", _
-                          L(Kanaldaten(zeile).Numerisch.ToString, 5) + "d ", _
-                    L(Kanaldaten(zeile).Anzeige, 6), _
+            DataRow = New String(7) {Auffuellen(zeile.ToString, 2), Auffuellen(Kanaldaten(zeile).Hextext, 4) + "h ", _
+                          Auffuellen(Kanaldaten(zeile).Numerisch.ToString, 5) + "d ", _
+                    Auffuellen(Kanaldaten(zeile).Anzeige, 6), _
                     Kanaldaten(zeile).Gueltig.ToString, _
                     Kanaldaten(zeile).Bezeichnung, _
                     Kanaldaten(zeile).Einheit + "    ", _

@@ -165,7 +165,7 @@ Public Class VerbindungsFrm
         Next
     End Sub
 
-    Private Sub ComboBox1_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles SerialPortCombo.SelectedValueChanged
+    Private Sub SerialPortCombo_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles SerialPortCombo.SelectedValueChanged
         Dim s As String
         s = SerialPortCombo.SelectedItem
         COMPort = GetCOMFromText(s)

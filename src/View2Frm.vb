@@ -25,9 +25,8 @@ Public Class View2Frm
     Private Sub ZeichneWerteFenster(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs, ByVal AktuellerKanal As Integer)
         Dim DigitalClock1 As clsDigitalClock = New clsDigitalClock(e.Graphics)
 
-        ' w holds the tile height and h its width, and every size below is taken from these.
-        Dim w As Integer = sender.ClientSize.Height
-        Dim h As Integer = sender.ClientSize.Width
+        Dim h As Integer = sender.ClientSize.Height
+        Dim w As Integer = sender.ClientSize.Width
         Dim x As Integer
         Dim y As Integer
 
@@ -43,25 +42,25 @@ Public Class View2Frm
         ' Comparing with Nothing also matches an empty string, so a missing value shows as 0.
         If Anzeige = Nothing Then Anzeige = "0"
         ' A 143 px tall tile gives a 95 px value font.
-        Dim GrößeAnzeigefont As Integer = w / 1.5
+        Dim GrößeAnzeigefont As Integer = h / 1.5
         Dim Anzeigefont As New Font(Me.Font.FontFamily, GrößeAnzeigefont, FontStyle.Regular, GraphicsUnit.Pixel)
 
         Dim sizeString As SizeF = DigitalClock1.MeasureString(Anzeige, Anzeigefont)
 
-        x = h - (h / 20) - sizeString.Width
-        y = w / 10
+        x = w - (w / 20) - sizeString.Width
+        y = h / 10
         DigitalClock1.DrawSegmentString(Anzeige, Anzeigefont, Brushes.Red, x, y)
         Anzeigefont.Dispose()
 
         Text = Text & " " & Einheit
 
-        GrößeAnzeigefont = w / 8
+        GrößeAnzeigefont = h / 8
         Dim Bezeichungsfont As New Font(Me.Font.FontFamily, GrößeAnzeigefont, FontStyle.Regular, GraphicsUnit.Pixel)
 
         'Hier ZeicheText
         sizeString = e.Graphics.MeasureString(Text, Bezeichungsfont)
-        x = h / 2 - (sizeString.Width / 2)
-        y = w - (w / 4.5)
+        x = w / 2 - (sizeString.Width / 2)
+        y = h - (h / 4.5)
         e.Graphics.DrawString(Text, Bezeichungsfont, Brushes.White, x, y)
         Bezeichungsfont.Dispose()
 
@@ -69,13 +68,13 @@ Public Class View2Frm
 
         Text = AktuellerKanal.ToString
 
-        GrößeAnzeigefont = w / 12
+        GrößeAnzeigefont = h / 12
         Dim KanalnummerFont As New Font(Me.Font.FontFamily, GrößeAnzeigefont, FontStyle.Regular, GraphicsUnit.Pixel)
 
         sizeString = e.Graphics.MeasureString(Text, KanalnummerFont)
 
-        x = h / 20
-        y = w / 30
+        x = w / 20
+        y = h / 30
 
         e.Graphics.DrawString(Text, KanalnummerFont, Brushes.Gray, x, y)
         KanalnummerFont.Dispose()

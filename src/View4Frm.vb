@@ -3,7 +3,7 @@ Imports System.Runtime.Serialization.Formatters.Soap
 Imports ZedGraph
 
 Public Class View4Frm
-    Dim Fortschritt As Double = 0.01
+    Dim Zeitfenster As Double = 0.01
     Dim Kanal1Datenliste As PointPairList
     Dim Kanal2Datenliste As PointPairList
     Dim Kanal3Datenliste As PointPairList
@@ -296,9 +296,9 @@ Public Class View4Frm
     Private Sub DisplayTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DisplayTimer.Tick
         ' get actual time window
         Dim Scale As Scale = ZedGraphControl1.GraphPane.XAxis.Scale
-        Fortschritt = TrackBar1.Value / 1000
+        Zeitfenster = TrackBar1.Value / 1000
 
-        Scale.Min = New XDate(Date.Now) - Fortschritt
+        Scale.Min = New XDate(Date.Now) - Zeitfenster
         Scale.Max = New XDate(Date.Now)
 
         ' adjust Zedgraph
@@ -373,7 +373,7 @@ Public Class View4Frm
         ' get actual time window
         Dim Scale As Scale = ZedGraphControl1.GraphPane.XAxis.Scale
 
-        Scale.Min = New XDate(NewCenterX) - Fortschritt
+        Scale.Min = New XDate(NewCenterX) - Zeitfenster
         Scale.Max = New XDate(NewCenterX)
 
         ' adjust Zedgraph
@@ -422,7 +422,7 @@ Public Class View4Frm
 
     End Sub
 
-    Private Sub Timer1_Tick_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DataTimer.Tick
+    Private Sub DataTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DataTimer.Tick
         Dim Zeitpunkt As Double
 
         Zeitpunkt = New XDate(Date.Now)
@@ -747,7 +747,7 @@ Public Class View4Frm
     End Sub
 
     ' pad to length
-    Private Function ML(ByVal s As String, ByVal n As Integer) As String
+    Private Function NullAuffuellen(ByVal s As String, ByVal n As Integer) As String
         If s.Length < n Then
             s = "0" & s
         End If
@@ -782,13 +782,13 @@ Public Class View4Frm
             ' Bild objectbezeichner
             Dim Tag, Monat, Jahr, Stunde, Minute, Sekunde As String
 
-            Tag = ML(date1.Day, 2)
-            Monat = ML(date1.Month, 2)
+            Tag = NullAuffuellen(date1.Day, 2)
+            Monat = NullAuffuellen(date1.Month, 2)
             Jahr = date1.Year
 
-            Stunde = ML(date1.Hour, 2)
-            Minute = ML(date1.Minute, 2)
-            Sekunde = ML(date1.Second, 2)
+            Stunde = NullAuffuellen(date1.Hour, 2)
+            Minute = NullAuffuellen(date1.Minute, 2)
+            Sekunde = NullAuffuellen(date1.Second, 2)
 
             MainFrm.ToolStripStatusLabel2.Text = Tag & "." & Monat & "." & Jahr & " " & Stunde & ":" & Minute & ":" & Sekunde
         Else

@@ -99,7 +99,7 @@ Public Class clsDigitalClock
                 x = Number(AscW(ch) - AscW("0"c), fnt, br, x, y)
 
             ElseIf ch.Equals("."c) Then
-                x = Point(fnt, br, x, y)
+                x = DecimalPoint(fnt, br, x, y)
             End If
 
         Next ch
@@ -133,7 +133,7 @@ Public Class clsDigitalClock
         Return x + 42 * g.DpiX * fnt.SizeInPoints / 72 / 72
     End Function
 
-    Private Function Point(ByVal fnt As Font, ByVal br As Brush, _
+    Private Function DecimalPoint(ByVal fnt As Font, ByVal br As Brush, _
         ByVal x As Single, ByVal y As Single) As Single
         Dim i As Integer
         Dim apt2(1)() As Point

@@ -86,7 +86,7 @@ Public Class AnsichtenTests
 
     Private Shared Sub Logge(ByVal Grafik As View4Frm, ByVal O2 As Double)
         AnzeigeKanaldaten(1).AnzeigeNumerisch = O2
-        Rufe(Grafik, "Timer1_Tick_1", Nothing, EventArgs.Empty)
+        Rufe(Grafik, "DataTimer_Tick", Nothing, EventArgs.Empty)
     End Sub
 
     <Fact>
