@@ -110,7 +110,6 @@ Module ExcelExportMod
     '       Value
     Public Sub XLSWriteCellLabel(ByVal acol As UShort, ByVal arow As UShort, ByVal avalue As String)
 
-        Dim CellTemp As Byte
         Dim ValueBytes(80) As Byte
         Dim CellLabelBytes(11) As Byte
 
@@ -149,8 +148,7 @@ Module ExcelExportMod
         ReDim ValueBytes(Math.Max(80, avalue.Length))
 
         For i As Integer = 0 To avalue.Length - 1
-            CellTemp = CByte(Asc(avalue.Chars(i)))
-            ValueBytes(i) = CellTemp
+            ValueBytes(i) = CByte(Asc(avalue.Chars(i)))
         Next
         aExcelFileStream.Write(ValueBytes, 0, avalue.Length)
 

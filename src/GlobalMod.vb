@@ -299,7 +299,6 @@ Module GlobalMod
 	''' times per channel.
 	''' </summary>
 	Public Function LeseDefaultBezeichnung(ByVal Kanalnummer As Integer) As String
-		Dim liesDefault As String
 		Dim StreamInhalt As String
 		Dim StreamArray() As String
 		Dim StreamNummer As String
@@ -310,8 +309,7 @@ Module GlobalMod
 		' plain ASCII. Units such as "°C" are read by the other functions, which decode UTF-8.
 		SReader = New IO.StreamReader(Defaultdateiname, System.Text.Encoding.ASCII)
 		Do While SReader.EndOfStream = False
-			liesDefault = SReader.ReadLine
-			StreamInhalt = liesDefault
+			StreamInhalt = SReader.ReadLine
 			' A line is number;name;unit;max;colour. A matching line with fewer than five fields
 			' throws when a higher field is indexed.
 			StreamArray = StreamInhalt.Split(";")
@@ -329,7 +327,6 @@ Module GlobalMod
 	End Function
 
 	Public Function LeseDefaultEinheit(ByVal Kanalnummer As Integer) As String
-		Dim liesDefault As String
 		Dim StreamInhalt As String
 		Dim StreamArray() As String
 		Dim StreamNummer As String
@@ -339,8 +336,7 @@ Module GlobalMod
 
 		SReader = New IO.StreamReader(Defaultdateiname, False)
 		Do While SReader.EndOfStream = False
-			liesDefault = SReader.ReadLine
-			StreamInhalt = liesDefault
+			StreamInhalt = SReader.ReadLine
 			StreamArray = StreamInhalt.Split(";")
 			StreamNummer = StreamArray(0)
 			If StreamNummer = Kanalnummer.ToString Then
@@ -353,7 +349,6 @@ Module GlobalMod
 	End Function
 
 	Public Function LeseDefaultMaxWert(ByVal Kanalnummer As Integer) As String
-		Dim liesDefault As String
 		Dim StreamInhalt As String
 		Dim StreamArray() As String
 		Dim StreamNummer As String
@@ -362,8 +357,7 @@ Module GlobalMod
 
 		SReader = New IO.StreamReader(Defaultdateiname)
 		Do While SReader.EndOfStream = False
-			liesDefault = SReader.ReadLine
-			StreamInhalt = liesDefault
+			StreamInhalt = SReader.ReadLine
 			StreamArray = StreamInhalt.Split(";")
 			StreamNummer = StreamArray(0)
 			If StreamNummer = Kanalnummer.ToString Then
@@ -376,7 +370,6 @@ Module GlobalMod
 	End Function
 
 	Public Function LeseDefaultFarbe(ByVal Kanalnummer As Integer) As String
-		Dim liesDefault As String
 		Dim StreamInhalt As String
 		Dim StreamArray() As String
 		Dim StreamNummer As String
@@ -385,8 +378,7 @@ Module GlobalMod
 
 		SReader = New IO.StreamReader(Defaultdateiname)
 		Do While SReader.EndOfStream = False
-			liesDefault = SReader.ReadLine
-			StreamInhalt = liesDefault
+			StreamInhalt = SReader.ReadLine
 			StreamArray = StreamInhalt.Split(";")
 			StreamNummer = StreamArray(0)
 			If StreamNummer = Kanalnummer.ToString Then
@@ -612,8 +604,6 @@ Module GlobalMod
 	''' guaranteed.
 	''' </summary>
 	Public Function HolePortNamen() As String()
-		Dim PortsArray() As String
-		PortsArray = IO.Ports.SerialPort.GetPortNames
-		Return PortsArray
+		Return IO.Ports.SerialPort.GetPortNames
 	End Function
 End Module

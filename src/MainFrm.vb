@@ -157,14 +157,12 @@ Public Class MainFrm
     Private Sub WindowNewMenu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         'Uncheck all items.
-        Dim menu As New ToolStripDropDownMenu
-        Dim item As New ToolStripMenuItem
+        Dim menu As ToolStripDropDownMenu = sender.Owner
+        Dim item As ToolStripMenuItem
 
-        menu = sender.Owner
         Dim i As Integer
         For i = 0 To menu.Items.Count - 1
-            ' The cast holds because CreateChannelMenu adds only ToolStripMenuItem entries.
-            item = CType(menu.Items(i), ToolStripMenuItem)
+            item = menu.Items(i)
             item.Checked = False
         Next
 

@@ -17,7 +17,6 @@ Public Class RawDataFrm
         ' Alle 3 Sekungen mal schauen
 
         Dim ZeichenNr As Integer
-        Dim FormatOK As Boolean = True
         Dim s As String = MainFrm.SerialPort1.PortName + " " + MainFrm.SerialPort1.BaudRate.ToString
 
 
@@ -33,7 +32,7 @@ Public Class RawDataFrm
         ' applies on ticks that leave early through one of the Exit Sub paths.
         DatenDarstellen()
 
-        If DemoMode And FormatOK Then
+        If DemoMode Then
             ' The reader is opened on the first demo tick and stays open, so each tick reads the
             ' next line.
             If Demodatei Is Nothing Then Demodatei = New IO.StreamReader(Demodateiname, False)
@@ -613,7 +612,7 @@ Public Class RawDataFrm
     ''' This rounds to a whole degree: 20 °C gives 68 °F and 100 °C gives 212.
     ''' </summary>
     Private Function CToF(ByVal nCelsius As Double) As Integer
-        Return Math.Round(Math.Round(nCelsius * 9 / 5 + 32))
+        Return Math.Round(nCelsius * 9 / 5 + 32)
     End Function
 
     ''' <summary>
@@ -704,18 +703,18 @@ Public Class RawDataFrm
 
 
         If Kanaldaten(7).Gueltig = False Then Kanaldaten(7).Numerisch = 0
-        Kanaldaten(7).Anzeige = Format(Kanaldaten(7).AnzeigeNumerisch.ToString, "")
+        Kanaldaten(7).Anzeige = Kanaldaten(7).AnzeigeNumerisch.ToString
     End Sub
 
     Private Sub BerechneKanal8()
         Kanaldaten(8).AnzeigeNumerisch = Kanaldaten(8).Numerisch
-        Kanaldaten(8).Anzeige = Format(Kanaldaten(8).AnzeigeNumerisch.ToString, "")
+        Kanaldaten(8).Anzeige = Kanaldaten(8).AnzeigeNumerisch.ToString
 
     End Sub
 
     Private Sub BerechneKanal9()
         Kanaldaten(9).AnzeigeNumerisch = Kanaldaten(9).Numerisch
-        Kanaldaten(9).Anzeige = Format(Kanaldaten(9).AnzeigeNumerisch.ToString, "")
+        Kanaldaten(9).Anzeige = Kanaldaten(9).AnzeigeNumerisch.ToString
     End Sub
 
     Private Sub BerechneKanal10()
@@ -730,14 +729,14 @@ Public Class RawDataFrm
 
 
         Kanaldaten(10).AnzeigeNumerisch = Kanaldaten(10).Numerisch
-        Kanaldaten(10).Anzeige = Format(Kanaldaten(10).AnzeigeNumerisch.ToString, "")
+        Kanaldaten(10).Anzeige = Kanaldaten(10).AnzeigeNumerisch.ToString
 
     End Sub
 
     Private Sub BerechneKanal11()
 
         Kanaldaten(11).AnzeigeNumerisch = Kanaldaten(11).Numerisch
-        Kanaldaten(11).Anzeige = Format(Kanaldaten(11).AnzeigeNumerisch.ToString, "")
+        Kanaldaten(11).Anzeige = Kanaldaten(11).AnzeigeNumerisch.ToString
 
     End Sub
 
@@ -904,7 +903,7 @@ Public Class RawDataFrm
         ' The result is valid when either input is. An input reset by SetzeKanalUngueltig or by a
         ' timeout contributes 0 to the sum.
         If Kanaldaten(8).Gueltig = True Or Kanaldaten(10).Gueltig = True Then
-            Kanaldaten(22).Numerisch = CInt(Kanaldaten(8).Numerisch + Kanaldaten(10).Numerisch)
+            Kanaldaten(22).Numerisch = Kanaldaten(8).Numerisch + Kanaldaten(10).Numerisch
             Kanaldaten(22).Gueltig = True
         Else
             Kanaldaten(22).Numerisch = 0

@@ -1,8 +1,4 @@
 Imports System.Windows.Forms
-Imports System.Runtime.Serialization.Formatters.Soap.SoapFormatter
-Imports System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
-Imports System.Runtime.Serialization.Formatters.Soap
-Imports System.Runtime.Serialization.Formatters.Binary
 
 ''' <summary>
 ''' Settings live in shared globals; Load copies them into the controls and only OK copies them
@@ -11,9 +7,6 @@ Imports System.Runtime.Serialization.Formatters.Binary
 Public Class VerbindungsFrm
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
-
-        Dim sText As String
-        Dim COlr As Color
         NO2Calculated = CheckBox1.Checked
         CelsiusToFahrenheit = CheckBox2.Checked
         ReceiveASCIIMode = CheckBox3.Checked
@@ -28,18 +21,14 @@ Public Class VerbindungsFrm
         ' Grid row lfdnr - 1 holds channel lfdnr, so this relies on Load having added exactly 38
         ' rows in channel order. A cleared cell holds DBNull, which Convert.ToString makes "".
         For lfdnr As Integer = 1 To MaxKanal
-            sText = Convert.ToString(DataGridView1.Rows(lfdnr - 1).Cells(1).Value)
-            Kanaldaten(lfdnr).Bezeichnung = sText
-            sText = Convert.ToString(DataGridView1.Rows(lfdnr - 1).Cells(2).Value)
-            Kanaldaten(lfdnr).Einheit = sText
-            sText = Convert.ToString(DataGridView1.Rows(lfdnr - 1).Cells(3).Value)
+            Kanaldaten(lfdnr).Bezeichnung = Convert.ToString(DataGridView1.Rows(lfdnr - 1).Cells(1).Value)
+            Kanaldaten(lfdnr).Einheit = Convert.ToString(DataGridView1.Rows(lfdnr - 1).Cells(2).Value)
             ' Val reads only the leading number, so "12.5 ppm" becomes 12.5 and non-numeric text
             ' becomes 0.
-            Kanaldaten(lfdnr).MaxWert = Val(sText)
+            Kanaldaten(lfdnr).MaxWert = Val(Convert.ToString(DataGridView1.Rows(lfdnr - 1).Cells(3).Value))
             ' The colour column is a button column with no value, so the colour is kept in the
             ' cell's BackColor style.
-            Colr = DataGridView1.Rows(lfdnr - 1).Cells(4).Style.BackColor
-            Kanaldaten(lfdnr).Farbe = Colr
+            Kanaldaten(lfdnr).Farbe = DataGridView1.Rows(lfdnr - 1).Cells(4).Style.BackColor
         Next
         DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()
@@ -57,9 +46,7 @@ Public Class VerbindungsFrm
     Function GetCOMFromText(ByVal s As String) As String
         Dim i As Integer
         Dim h As String
-        Dim dummy As String
         h = ""
-        dummy = ""
         If s.Length > 0 Then
             For i = 0 To s.Length - 1
                 If s(i) = " " Then
@@ -68,9 +55,8 @@ Public Class VerbindungsFrm
                     h = h + s(i)
                 End If
             Next
-            dummy = h
         End If
-        Return dummy
+        Return h
     End Function
 
     Private Sub VerbindungsFrm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -166,10 +152,7 @@ Public Class VerbindungsFrm
     End Sub
 
     Private Sub SerialPortCombo_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles SerialPortCombo.SelectedValueChanged
-        Dim s As String
-        s = SerialPortCombo.SelectedItem
-        COMPort = GetCOMFromText(s)
-        COMPort = COMPort
+        COMPort = GetCOMFromText(SerialPortCombo.SelectedItem)
     End Sub
 
     Private Sub DataGridView1_CellClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellClick

@@ -41,8 +41,6 @@ Public Class View1Frm
         FontSize = Me.ClientSize.Height / 30
         Dim Anzeigefont As New Font("Arial", FontSize)
 
-        Dim Bezeichungsfont As Font = Anzeigefont
-
 
         Dim sText As String
         Dim sAnzeige As String
@@ -55,14 +53,14 @@ Public Class View1Frm
         For i = 1 To MaxKanal
             sText = Kanaldaten(i).Bezeichnung & " : "
             sAnzeige = Kanaldaten(i).Anzeige & " " & Kanaldaten(i).Einheit
-            e.Graphics.DrawString(sText, Bezeichungsfont, Brush, Display_x + 10, Display_y + 10)
-            sizeText = e.Graphics.MeasureString(sAnzeige, Bezeichungsfont)
-            e.Graphics.DrawString(sAnzeige, Bezeichungsfont, Brush, Display_x + Me.ClientSize.Width / 2 - sizeText.Width - 10, Display_y + 10)
+            e.Graphics.DrawString(sText, Anzeigefont, Brush, Display_x + 10, Display_y + 10)
+            sizeText = e.Graphics.MeasureString(sAnzeige, Anzeigefont)
+            e.Graphics.DrawString(sAnzeige, Anzeigefont, Brush, Display_x + Me.ClientSize.Width / 2 - sizeText.Width - 10, Display_y + 10)
 
             ' Row pitch is a twentieth of the height, 13.65 px at 273 px.
             Display_y = Display_y + Me.ClientSize.Height / 20
             ' A row that would cross the bottom edge moves to the top of the next column.
-            If Display_y > Me.ClientSize.Height - Bezeichungsfont.Height - 10 Then
+            If Display_y > Me.ClientSize.Height - Anzeigefont.Height - 10 Then
                 Display_y = 0
                 Display_x = Display_x + Me.ClientSize.Width / 2
             End If

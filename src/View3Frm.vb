@@ -25,15 +25,12 @@ Public Class View3Frm
     End Sub
 
     Private Sub View3Frm_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
-        Dim graph As Graphics = CreateGraphics()
-        graph.Dispose()
         Dim rec As New Rectangle(0, 0, Width, Height)
         Dim lbg As New Drawing2D.LinearGradientBrush(rec, Color.White, Color.Blue, Drawing2D.LinearGradientMode.Vertical)
         e.Graphics.FillRectangle(lbg, rec)
         lbg.Dispose()
 
-        Dim k As Integer = 10
-        Dim fnt As New Font(Font.FontFamily, k, FontStyle.Regular, GraphicsUnit.Pixel)
+        Dim fnt As New Font(Font.FontFamily, 10, FontStyle.Regular, GraphicsUnit.Pixel)
 
         ' Integer assignment rounds, so a 405 by 616 client area gives a 12 pixel bold font and 77
         ' pixel columns.
@@ -79,7 +76,7 @@ Public Class View3Frm
 
         Dim BalkenBaseTop As Integer = 30
         Dim BalkenBaseDown As Integer = ClientSize.Height - 2 * vk - 70
-        For k = 1 To MaxAnzeigeKanal
+        For k As Integer = 1 To MaxAnzeigeKanal
             Dim w, m As Integer
             w = AnzeigeKanaldaten(k).AnzeigeNumerisch
             m = AnzeigeKanaldaten(k).MaxWert
@@ -105,15 +102,15 @@ Public Class View3Frm
             Dim vy As Integer = BalkenBaseTop + BalkenBaseDown - BalkenHeight
             Dim vh As Integer = BalkenHeight
             Dim vbar As New Rectangle(vx, vy, vw, vh)
-            Dim vs As Object = 8
-            Dim vo As Object = 8
-            Dim vrec As Object = New Rectangle(vx, vy + vh - vo, vw, 2 * vs)
+            Dim vs As Integer = 8
+            Dim vo As Integer = 8
+            Dim vrec As New Rectangle(vx, vy + vh - vo, vw, 2 * vs)
             e.Graphics.FillEllipse(lbg, vrec)
             e.Graphics.FillRectangle(lbg, vbar)
             lbg.Dispose()
             ' The top ellipse is drawn last in solid colour so it covers the bar's top edge; the
             ' bottom ellipse is centred on the bar's base.
-            Dim vrecTop As Object = New Rectangle(vx, vy - vs, vw, 2 * vs)
+            Dim vrecTop As New Rectangle(vx, vy - vs, vw, 2 * vs)
             Dim vbr As Brush = New SolidBrush(col)
             e.Graphics.FillEllipse(vbr, vrecTop)
             vbr.Dispose()

@@ -146,14 +146,12 @@ Public Class View4Frm
 
     Private Sub BtnPaintEvent(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
 
-        Dim myInt As Integer = 8
-        Dim myFont As New Font("Arial", myInt)
+        Dim myFont As New Font("Arial", 8)
         Dim n As Integer = sender.tag
 
         Dim myBrush As Brush = New SolidBrush(Color.Black)
         Dim myBrushC As Brush
         Dim myColor As Color
-        Dim myPen As Pen = New Pen(Color.Black)
         Dim myPenC As Pen
         Dim myText As String
 
@@ -193,7 +191,6 @@ Public Class View4Frm
         e.Graphics.DrawRectangle(myPenC, 0, myHeight - GroesseSymbole, myWidth, GroesseSymbole)
         myFont.Dispose()
         myBrush.Dispose()
-        myPen.Dispose()
         myBrushC.Dispose()
         myPenC.Dispose()
 
@@ -563,12 +560,11 @@ Public Class View4Frm
     Private Function ToDec(ByVal s As String) As String
         ' allen Kommata und Punkte durch Dezimaltrennzeichen ersetzen
 
-        Dim MyDec As String = "."
         Dim i As Integer
         ToDec = ""
         For i = 0 To s.Length - 1
             If s(i) = "," Or s(i) = "." Then
-                ToDec &= MyDec
+                ToDec &= MyDecSeparator
             Else
                 ToDec &= s(i)
             End If
@@ -803,8 +799,7 @@ Public Class View4Frm
 
     Private Sub GrBtn1_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
 
-        Dim myInt As Integer = 8
-        Dim myFont As New Font("Arial", myInt)
+        Dim myFont As New Font("Arial", 8)
         Dim n As Integer
         Dim myBrush As Brush
         Dim myColor As Color
