@@ -659,18 +659,18 @@ Public Class View4Frm
         Next
 
         Dim Datum As DateTime
-        Dim XLSSpltString1 As String
-        Dim XLSSpltString2 As String
-        Dim XLSSpltString3 As String
+        Dim DatumZeitText As String
+        Dim DatumText As String
+        Dim ZeitText As String
 
         For j As Integer = 1 To Kanal1Datenliste.Count
             Datum = DateTime.FromOADate(Kanal1Datenliste(j - 1).X)
-            XLSSpltString1 = SeperateDateTime(Datum.ToString)
-            XLSSpltString2 = XLSSpltString1.Substring(0, XLSSpltString1.IndexOf(";"))
-            XLSSpltString3 = XLSSpltString1.Substring(XLSSpltString1.IndexOf(";") + 1, XLSSpltString1.Length - XLSSpltString1.IndexOf(";") - 1)
+            DatumZeitText = SeperateDateTime(Datum.ToString)
+            DatumText = DatumZeitText.Substring(0, DatumZeitText.IndexOf(MySep))
+            ZeitText = DatumZeitText.Substring(DatumZeitText.IndexOf(MySep) + 1, DatumZeitText.Length - DatumZeitText.IndexOf(MySep) - 1)
 
-            XLSWriteCellLabel(0, j, XLSSpltString2)
-            XLSWriteCellLabel(1, j, XLSSpltString3)
+            XLSWriteCellLabel(0, j, DatumText)
+            XLSWriteCellLabel(1, j, ZeitText)
 
             XLSWriteCellNumber(2, j, Kanal1Datenliste.Item(j - 1).Y)
             XLSWriteCellNumber(3, j, Kanal2Datenliste.Item(j - 1).Y)
